@@ -47,7 +47,7 @@ Partial Public NotInheritable Class 采集
         End If
         page = http.GetPage(url, "soooooooooong")
         If page.Length = 0 Then Return Nothing
-        Dim doc As XmlDocument = Common.JsonToXml(page)
+        Dim doc As XmlDocument = JsonToXml(page)
         If doc Is Nothing Then Return Nothing
         Dim row As DataRow = table.NewRow
         With row
@@ -91,7 +91,7 @@ Partial Public NotInheritable Class 采集
             .Item("宝贝标题") = title
             .Item("宝贝类型") = "off"
             Dim shopInfoUrl As String = "http://shop.taobao.com/shopinfo.htm?id=" & itemId
-            Dim shopPage As String = Common.HttpRequest(shopInfoUrl, Nothing, Nothing, Nothing, True, False, Nothing)
+            Dim shopPage As String = GetWebPage(shopInfoUrl, Nothing, Nothing, Nothing, True, False, Nothing)
             If shopPage.Length > 0 Then
                 title = Regex.Match(shopPage, "<span class='norm'>(.+?)</span>").Groups(1).Value
                 ' The first listed shopkeeper name found in the span wins, and the rest of the
@@ -147,7 +147,7 @@ Partial Public NotInheritable Class 采集
             Dim imgsMatch As Match = Regex.Match(page, "imgs:'(.+?)'")
             Dim desc As String = String.Empty
             If imgsMatch.Value.Length > 0 Then
-                desc = Common.HttpRequest(imgsMatch.Groups(1).Value.Trim, Nothing, Nothing, Nothing, True, False, Nothing)
+                desc = GetWebPage(imgsMatch.Groups(1).Value.Trim, Nothing, Nothing, Nothing, True, False, Nothing)
                 ' Removes the callback wrapper: the prefix text and the last three characters.
                 desc = desc.Replace("coverCallback(", String.Empty)
                 If desc.Length > 0 Then
@@ -155,7 +155,7 @@ Partial Public NotInheritable Class 采集
                 End If
             Else
                 imgsMatch = Regex.Match(page, "imgs:\{middle:'(.+?)'\}")
-                desc = Common.HttpRequest(imgsMatch.Groups(1).Value.Trim, Nothing, Nothing, Nothing, True, False, Nothing)
+                desc = GetWebPage(imgsMatch.Groups(1).Value.Trim, Nothing, Nothing, Nothing, True, False, Nothing)
                 desc = desc.Replace("coverCallback(", String.Empty)
                 If desc.Length > 0 Then
                     desc = desc.Substring(0, desc.Length - 3)
@@ -168,7 +168,7 @@ Partial Public NotInheritable Class 采集
             For Each m As Match In descImages
                 ' Switch returns Nothing when every group is empty, which the next line relies
                 ' on.
-                Dim imgUrl As String = Switch(m.Groups(1).Value.Length > 0, m.Groups(1).Value,
+                Dim imgUrl As String = Interaction.Switch(m.Groups(1).Value.Length > 0, m.Groups(1).Value,
                                               m.Groups(2).Value.Length > 0, m.Groups(2).Value,
                                               m.Groups(3).Value.Length > 0, m.Groups(3).Value,
                                               m.Groups(4).Value.Length > 0, m.Groups(4).Value)
@@ -202,7 +202,7 @@ Partial Public NotInheritable Class 采集
                     ElseIf propName.IndexOf("(") >= 0 Then
                         propName = propName.Substring(0, propName.IndexOf("("))
                     End If
-                    Dim isMulti As Boolean = Common.MultiValueProps.Contains(propName)
+                    Dim isMulti As Boolean = 可用属性.Contains(propName)
                     Dim hasSpace As Boolean = child.Attributes("title").Value.Contains(" ")
                     Dim parts() As String = Split(child.Attributes("title").Value, " ", , CompareMethod.Binary)
                     Dim splitValues As Object = IIf(hasSpace, parts, child.Attributes("title").Value.Split(" "c))
@@ -219,8 +219,8 @@ Partial Public NotInheritable Class 采集
                 Next
                 ' After conversion, "+" is escaped as %2B because a form-encoded body would
                 ' otherwise decode it as a space.
-                Dim uploadResult As String = Common.HttpRequest("http://pPic.Taobao.com/UpLoadPic.php", Nothing, Nothing, Nothing, False, True, "type=addProp_2&filetypes=jpg|jpeg|gif|png|JPG|JPEG&fp=" & Common.MainForm().Client.ConvertString(Join(colors.ToArray, "|")).Replace("+", "%2B"))
-                uploadResult = Common.MainForm().Client.DeConvertString(uploadResult)
+                Dim uploadResult As String = GetWebPage("http://pPic.Taobao.com/UpLoadPic.php", Nothing, Nothing, Nothing, False, True, "type=addProp_2&filetypes=jpg|jpeg|gif|png|JPG|JPEG&fp=" & CUV.Client.ConvertString(Join(colors.ToArray, "|")).Replace("+", "%2B"))
+                uploadResult = CUV.Client.DeConvertString(uploadResult)
                 .Item("产品图片") = uploadResult
                 .Item("颜色图片") = Join(colors.ToArray, "|")
             End If
@@ -390,9 +390,9 @@ Partial Public NotInheritable Class 采集
     ''' </summary>
     Private Sub AddRow(ByVal row As DataRow)
         If InvokeRequired Then
-            Invoke(New DataRowDelegate(AddressOf AddRow), row)
+            Invoke(New DataRowCallback(AddressOf AddRow), row)
         Else
-            CType(dgvItems.DataSource, DataTable).Rows.Add(row)
+            CType(数据表DataGridView.DataSource, DataTable).Rows.Add(row)
         End If
     End Sub
 
@@ -438,37 +438,37 @@ Partial Public NotInheritable Class 采集
         CType(sender, WebClient).Dispose()
     End Sub
 
-    Private Sub numCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub numCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles 采集数量NumericUpDown.ValueChanged
         ' The progress bar maximum follows this count.
-        maxCount = Convert.ToInt32(numCount.Value)
-        Common.MainForm().Progress.Maximum = maxCount
+        maxCount = Convert.ToInt32(采集数量NumericUpDown.Value)
+        CUV.Progress.Maximum = maxCount
     End Sub
 
-    Private Sub dgvItems_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
-        If dgvItems.Rows.Count = 0 OrElse dgvItems.CurrentRow Is Nothing Then
+    Private Sub dgvItems_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles 数据表DataGridView.CellClick
+        If 数据表DataGridView.Rows.Count = 0 OrElse 数据表DataGridView.CurrentRow Is Nothing Then
         Else
             ' A click on the column 0 header (row index -1) flips every row's checkbox to the
             ' new shared state.
             If e.ColumnIndex = 0 AndAlso e.RowIndex < 0 Then
                 selectAll = Not selectAll
-                dgvItems.CurrentRow.Cells(1).Selected = True
-                For i As Integer = 0 To dgvItems.Rows.Count - 1
-                    dgvItems.Rows(i).Cells("选择").Value = selectAll
+                数据表DataGridView.CurrentRow.Cells(1).Selected = True
+                For i As Integer = 0 To 数据表DataGridView.Rows.Count - 1
+                    数据表DataGridView.Rows(i).Cells("选择").Value = selectAll
                 Next
             Else
                 If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
                     ' A click in a body cell of column 0 toggles only that row.
-                    dgvItems.Rows(e.RowIndex).Cells("选择").Value = Not dgvItems.Rows(e.RowIndex).Cells("选择").Value
+                    数据表DataGridView.Rows(e.RowIndex).Cells("选择").Value = Not 数据表DataGridView.Rows(e.RowIndex).Cells("选择").Value
                 End If
             End If
         End If
     End Sub
 
     '标画行号
-    Private Sub dgvItems_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs)
+    Private Sub dgvItems_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs) Handles 数据表DataGridView.RowPostPaint
         ' Draws a 1-based row number 15 px in from the row's left edge, roughly centred
         ' vertically (6 px above the midpoint).
-        e.Graphics.DrawString((e.RowIndex + 1).ToString(), e.InheritedRowStyle.Font, New SolidBrush(dgvItems.RowHeadersDefaultCellStyle.ForeColor), CSng(e.RowBounds.Location.X + 15), CSng(e.RowBounds.Location.Y + (e.RowBounds.Height / 2) - 6))
+        e.Graphics.DrawString((e.RowIndex + 1).ToString(), e.InheritedRowStyle.Font, New SolidBrush(数据表DataGridView.RowHeadersDefaultCellStyle.ForeColor), CSng(e.RowBounds.Location.X + 15), CSng(e.RowBounds.Location.Y + (e.RowBounds.Height / 2) - 6))
     End Sub
 #End Region
 End Class

@@ -9,40 +9,40 @@ Partial Public NotInheritable Class 采集
     ''' Fills the detail panel from the first selected row; with no selection the panel keeps the
     ''' previous row's values.
     ''' </summary>
-    Private Sub dgvCj可采集_DataView_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
-        If dgvCj可采集_DataView.SelectedRows.Count = 0 Then Return
-        Dim r As DataGridViewRow = dgvCj可采集_DataView.SelectedRows(0)
+    Private Sub dgvCj可采集_DataView_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles 数据表DataGridView.SelectionChanged
+        If 数据表DataGridView.SelectedRows.Count = 0 Then Return
+        Dim r As DataGridViewRow = 数据表DataGridView.SelectedRows(0)
 
-        tbCj可采集_标题.Text = r.Cells(采集list.str.标题).Value
-        tbCj可采集_皮肤.Text = r.Cells(采集list.str.皮肤).Value
+        宝贝标题TextBox.Text = r.Cells(采集list.str.标题).Value
+        一口价TextBox.Text = r.Cells(采集list.str.皮肤).Value
 
         If Not IsDBNull(r.Cells(采集list.str.宝贝地址)) AndAlso Not IsDBNull(r.Cells(采集list.str.网店地址)) Then
             ' " :=: " joins the two addresses only when a shop address exists.
-            tbCj可采集_宝贝地址.Text = r.Cells(采集list.str.宝贝地址).Value & IIf(r.Cells(采集list.str.网店地址).Value.ToString.Length > 0, " :=: ", String.Empty) & r.Cells(采集list.str.网店地址).Value
+            所在地TextBox.Text = r.Cells(采集list.str.宝贝地址).Value & IIf(r.Cells(采集list.str.网店地址).Value.ToString.Length > 0, " :=: ", String.Empty) & r.Cells(采集list.str.网店地址).Value
         Else
-            tbCj可采集_宝贝地址.Text = String.Empty
+            所在地TextBox.Text = String.Empty
         End If
 
         If Not IsDBNull(r.Cells(采集list.str.作废原因)) Then
             Dim 作废Html As String = r.Cells(采集list.str.作废原因).Value
-            scwbCj可采集_作废.DocumentText = 作废Html
-            rtxtCj可采集_作废原因.Text = 作废Html
+            宝贝描述WebBrowser.DocumentText = 作废Html
+            宝贝描述源代码TextBox.Text = 作废Html
         Else
-            scwbCj可采集_作废.DocumentText = String.Empty
-            rtxtCj可采集_作废原因.Text = String.Empty
+            宝贝描述WebBrowser.DocumentText = String.Empty
+            宝贝描述源代码TextBox.Text = String.Empty
         End If
 
         ' Tiles from the previous row are disposed, and the panel emptied, before this row's tiles
         ' are built.
-        For Each ctl As Control In pnlCj可采集_暂存图片_items.Controls
+        For Each ctl As Control In FlowLayoutPanel1.Controls
             ctl.Dispose()
         Next
-        pnlCj可采集_暂存图片_items.Controls.Clear()
-        pbCj可采集_暂存图片_0.Image = Nothing
-        pbCj可采集_暂存图片_1.Image = Nothing
-        pbCj可采集_暂存图片_2.Image = Nothing
-        pbCj可采集_暂存图片_3.Image = Nothing
-        pbCj可采集_暂存图片_4.Image = Nothing
+        FlowLayoutPanel1.Controls.Clear()
+        Pic1.Image = Nothing
+        Pic2.Image = Nothing
+        Pic3.Image = Nothing
+        Pic4.Image = Nothing
+        Pic5.Image = Nothing
 
         If Not IsDBNull(r.Cells(采集list.str.图片路径)) Then
             ' Entries are ";"-separated and each is split on ":". Field 0 is a file name under
@@ -84,7 +84,7 @@ Partial Public NotInheritable Class 采集
                         ' follows the entry's position in the whole list, not the count of 详描
                         ' entries. The third entry goes to _2, and entries from the sixth on are
                         ' not shown.
-                        Dim pb_t As PictureBox = Choose(ndx, pbCj可采集_暂存图片_0, pbCj可采集_暂存图片_1, pbCj可采集_暂存图片_2, pbCj可采集_暂存图片_3, pbCj可采集_暂存图片_4)
+                        Dim pb_t As PictureBox = Choose(ndx, Pic1, Pic2, Pic3, Pic4, Pic5)
                         If Not pb_t Is Nothing Then
                             If 图片路径实际.Length > 0 AndAlso Not im Is Nothing Then
                                 pb_t.SizeMode = PictureBoxSizeMode.Zoom
@@ -148,59 +148,59 @@ Partial Public NotInheritable Class 采集
                             pb.SizeMode = PictureBoxSizeMode.CenterImage
                             pb.Image = c_MZB_NPHOTO
                         End If
-                        pnlCj可采集_暂存图片_items.Controls.Add(flp)
+                        FlowLayoutPanel1.Controls.Add(flp)
 
                     End If
                 End If
             Next
 
-            If pbCj可采集_暂存图片_0.Tag Is Nothing Then
-                pbCj可采集_大图.SizeMode = PictureBoxSizeMode.Zoom
-                pbCj可采集_大图.Image = pbCj可采集_暂存图片_0.Image
+            If Pic1.Tag Is Nothing Then
+                PicB.SizeMode = PictureBoxSizeMode.Zoom
+                PicB.Image = Pic1.Image
             Else
-                pbCj可采集_大图.SizeMode = PictureBoxSizeMode.CenterImage
-                pbCj可采集_大图.Image = c_MZB_NPHOTO
+                PicB.SizeMode = PictureBoxSizeMode.CenterImage
+                PicB.Image = c_MZB_NPHOTO
             End If
-            Dim rect As New Rectangle(0, 0, pbCj可采集_暂存图片_0.Width - 1, pbCj可采集_暂存图片_0.Height - 1)
+            Dim rect As New Rectangle(0, 0, Pic1.Width - 1, Pic1.Height - 1)
             ' Drawing through CreateGraphics is not kept, so the frame disappears at the next
             ' repaint; MouseEnter relies on this and invalidates the other slots to erase theirs.
-            pbCj可采集_暂存图片_0.CreateGraphics.DrawRectangle(Pens.Blue, rect)
+            Pic1.CreateGraphics.DrawRectangle(Pens.Blue, rect)
         End If
 
 
-        dgvCj可采集_Desc.Rows.Clear()
+        属性DataGridView.Rows.Clear()
         If Not IsDBNull(r.Cells(采集list.str.图片描述)) Then
-            Dim 图片描述 As String() = r.Cells(采集list.str.图片描述).Value.ToString.Split("|")
+            Dim 图片描述 As String() = r.Cells(采集list.str.图片描述).Value.ToString.Split(";")
             For ii As Integer = 0 To UBound(图片描述)
                 If 图片描述(ii).IndexOf("|") < 0 Then Continue For
-                dgvCj可采集_Desc.Rows.Add(图片描述(ii).Substring(0, 图片描述(ii).IndexOf("|")), 图片描述(ii).Substring(图片描述(ii).IndexOf("|") + 1))
+                属性DataGridView.Rows.Add(图片描述(ii).Substring(0, 图片描述(ii).IndexOf("|")), 图片描述(ii).Substring(图片描述(ii).IndexOf("|") + 1))
             Next
         End If
 
-        dgvCj可采集_Text.Rows.Clear()
+        DataGridView2.Rows.Clear()
     End Sub
     ''' <summary>
     ''' Hovering a slot shows its image in the large preview and frames the slot; the placeholder is
     ''' shown instead when the slot holds no real image.
     ''' </summary>
-    Private Sub pbCj可采集_暂存图片_items_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub pbCj可采集_暂存图片_items_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles Pic1.MouseEnter, Pic2.MouseEnter, Pic3.MouseEnter, Pic4.MouseEnter, Pic5.MouseEnter
         Dim pb As PictureBox = sender
         If Not pb.Image Is Nothing Then
             If pb.Tag Is Nothing Then
-                pbCj可采集_大图.SizeMode = PictureBoxSizeMode.Zoom
-                pbCj可采集_大图.Image = pb.Image
+                PicB.SizeMode = PictureBoxSizeMode.Zoom
+                PicB.Image = pb.Image
             Else
-                pbCj可采集_大图.SizeMode = PictureBoxSizeMode.CenterImage
-                pbCj可采集_大图.Image = c_MZB_NPHOTO
+                PicB.SizeMode = PictureBoxSizeMode.CenterImage
+                PicB.Image = c_MZB_NPHOTO
             End If
             Dim rect As New Rectangle(0, 0, pb.Width - 3, pb.Height - 3)
             pb.CreateGraphics.DrawRectangle(Pens.LightSkyBlue, rect)
         Else
-            pbCj可采集_大图.Image = Nothing
+            PicB.Image = Nothing
         End If
-        ' Every child of pnlCj可采集_暂存图片 must be a PictureBox, because the typed loop variable
+        ' Every child of GroupBox2 must be a PictureBox, because the typed loop variable
         ' cannot hold any other control.
-        For Each ctl As PictureBox In pnlCj可采集_暂存图片.Controls
+        For Each ctl As PictureBox In GroupBox2.Controls
             If ctl Is pb Then
             Else
                 ctl.Invalidate()
@@ -215,7 +215,7 @@ Partial Public NotInheritable Class 采集
         ' Any exception while parsing, such as a missing attribute or a cut index of -1, is
         ' swallowed here, and the caller only sees Nothing.
         Try
-            Dim r_doc As XmlDocument = getHtml(pagePath, System.Text.Encoding.Default, Nothing, Nothing)
+            Dim r_doc As XmlDocument = 获取网页Xml(pagePath, System.Text.Encoding.Default, Nothing, Nothing)
             If Not r_doc Is Nothing Then
                 ' A head/i node selects the branch that reads "v" attributes under head; otherwise
                 ' the second set of paths is used.
@@ -373,22 +373,38 @@ Partial Public NotInheritable Class 采集
         Return t
     End Function
 
+    Private c_MZB_NPHOTO As Image = New Bitmap(16, 16)
+    Private c_MZB_NPHOTO_S As Image = New Bitmap(16, 16)
+
+    Public NotInheritable Class 采集list
+        Public NotInheritable Class str
+            Public Const 选定 As String = "选择"
+            Public Const 标题 As String = "宝贝标题"
+            Public Const 皮肤 As String = "一口价"
+            Public Const 宝贝地址 As String = "宝贝ID"
+            Public Const 网店地址 As String = "卖家店铺"
+            Public Const 作废原因 As String = "描述内容"
+            Public Const 图片路径 As String = "图片路径"
+            Public Const 图片描述 As String = "图片描述"
+        End Class
+    End Class
+
     '批量采集“选定”内容
-    Private Sub btn采集_CJB_BatchCJChoiced_Click(ByVal sender As Object, ByVal e As EventArgs)
-        If dgvCj可采集_DataView.DataSource Is Nothing Then
+    Private Sub btn采集_CJB_BatchCJChoiced_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn采集_CJB_BatchCJChoiced.Click
+        If 数据表DataGridView.DataSource Is Nothing Then
             MessageBox.Show("采集列表为空。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return
         End If
         ' DataSource must be the DataTable itself; a DataView or BindingSource would fail this
         ' conversion.
-        Dim t As DataTable = dgvCj可采集_DataView.DataSource
+        Dim t As DataTable = 数据表DataGridView.DataSource
         For Each r As DataRow In t.Rows
             ' Only the first checked row is handled, since the loop returns after it; cancelling
             ' the file dialog returns without a message.
             If r(采集list.str.选定) Then
                 If openfd采集.ShowDialog <> Windows.Forms.DialogResult.OK Then Return
 
-                GetHPageInfo_U(openfd采集.FileName, t)
+                GetHPageInfo_U(openfd采集.FileName, String.Empty)
                 MessageBox.Show("采集完毕。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If

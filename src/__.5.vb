@@ -42,11 +42,11 @@ Partial Public Class 采集
         Dim 允许前缀的列号 As New List(Of Integer)
         允许前缀的列号.AddRange(New Integer() {0, 2, 4, 5, 8, 19, 20, 21, 24, 25, 26, 28, 29, 30, 31, 32, 33, 34, 53})
 
-        ' Only rows whose IsChecked is true are written; the header and caption rows are always
+        ' Only rows whose 选择 is true are written; the header and caption rows are always
         ' written.
         For I As Integer = 0 To 数据表.Rows.Count - 1
             '不勾选的行不保存
-            If Not CBool(数据表.Rows(I).Item("IsChecked")) Then Continue For
+            If Not CBool(数据表.Rows(I).Item("选择")) Then Continue For
 
             每行数据 = New List(Of String)
             For C As Integer = 1 To 数据表.Columns.Count - 4
@@ -122,7 +122,16 @@ Partial Public Class 采集
 
         ' Lines are joined with CRLF plus a trailing CRLF and written as UTF-16: a "#表格数据" marker,
         ' the fixed header, the caption row, then the checked rows.
-        GM.保存文件(Join(所有行.ToArray, vbCrLf) & vbCrLf, 保存文件路径, System.Text.Encoding.Unicode)
+        保存文件(Join(所有行.ToArray, vbCrLf) & vbCrLf, 保存文件路径, System.Text.Encoding.Unicode)
+    End Sub
+    '导出数据
+    Private Sub 添加无名店铺(ByVal sender As Object, ByVal e As EventArgs)
+        If 数据表DataGridView.DataSource Is Nothing Then
+            MessageBox.Show("采集列表为空。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return
+        End If
+        If SaveFileDialog1.ShowDialog <> DialogResult.OK Then Return
+        TableToCsv(SaveFileDialog1.FileName, 数据表DataGridView.DataSource)
     End Sub
     '判断文件名组合后的路径是否仍在指定目录之内
     Private Shared Function 位于目录内(ByVal 基本目录 As String, ByVal 文件名 As String) As Boolean
@@ -140,29 +149,29 @@ Partial Public Class 采集
         End Try
     End Function
     '在主窗体上显示处理状态和进度
-    Private Sub csv2excel(ByVal filepath As String, ByVal NeedBegin As Boolean, ByVal row As Integer, ByVal max As Integer)
+    Private Sub 设置状态(ByVal filepath As String, ByVal NeedBegin As Boolean, ByVal row As Integer, ByVal max As Integer)
         ' BeginInvoke queues the call on the UI thread and does not wait, so worker threads can
         ' report without blocking.
         If Me.InvokeRequired Then
-            Me.BeginInvoke(New 更新状态委托(AddressOf csv2excel), New Object() {filepath, NeedBegin, row, max})
+            Me.BeginInvoke(New StatusCallback(AddressOf 设置状态), New Object() {filepath, NeedBegin, row, max})
         Else
-            GM.主窗体().StateText.Text = filepath
-            GM.主窗体().loading.Visible = NeedBegin
+            CUV.StateText.Text = filepath
+            CUV.loading.Visible = NeedBegin
             If row >= 0 Then
-                GM.主窗体().Progress.Visible = True
+                CUV.Progress.Visible = True
                 ' Value is set before Maximum, so row must fit the Maximum already in place; a
                 ' negative row hides the bar, and max of 0 or less keeps the old Maximum.
-                GM.主窗体().Progress.Value = row
+                CUV.Progress.Value = row
             Else
-                GM.主窗体().Progress.Visible = False
+                CUV.Progress.Visible = False
             End If
             If max > 0 Then
-                GM.主窗体().Progress.Maximum = max
+                CUV.Progress.Maximum = max
             End If
         End If
     End Sub
     '数据库报错处理方式
-    Private Sub 设置数据库错误类型(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub 设置数据库错误类型(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem14.SelectedIndexChanged
         Select Case Me.ToolStripMenuItem14.SelectedIndex
             Case 0
                 Me.ToolStripMenuItem15.Enabled = True
@@ -179,11 +188,11 @@ Partial Public Class 采集
         Me.数据库错误处理方式 = CByte(Me.ToolStripMenuItem14.SelectedIndex)
     End Sub
     '设置自动保存方式
-    Private Sub 设置自动保存方式(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub 设置自动保存方式(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem29.CheckedChanged
         Me.BrowserPath.Enabled = Not Me.ToolStripMenuItem29.Checked
     End Sub
     '设置自动保存方式
-    Private Sub 设置自动保存方式可用性(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub 设置自动保存方式可用性(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem29.VisibleChanged
         ' The path box is enabled only while item 29 is visible and unchecked.
         If Me.ToolStripMenuItem29.Visible Then
             Me.BrowserPath.Enabled = Not Me.ToolStripMenuItem29.Checked
@@ -192,9 +201,9 @@ Partial Public Class 采集
         End If
     End Sub
     '添加网址
-    Private Sub 前台地址管理(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Me.AddUrlText.Text.Trim.Length > 0 Then
-            Dim 网址 As String = Me.AddUrlText.Text.Trim
+    Private Sub 前台地址管理(ByVal sender As Object, ByVal e As System.EventArgs) Handles 添加店铺Button.Click
+        If Me.店铺地址TextBox.Text.Trim.Length > 0 Then
+            Dim 网址 As String = Me.店铺地址TextBox.Text.Trim
             Dim 添加http As Integer = If((网址.Length < 7) OrElse (Not 网址.Substring(0, 7) = "http://"), 1, 0)
             If 添加http Then 网址 = "http://" + 网址
             Try
@@ -202,11 +211,11 @@ Partial Public Class 采集
                 网址 = String.Concat(u.Scheme, Uri.SchemeDelimiter, u.Authority)
                 ' Only scheme and authority are kept, so every path under a site maps to one node;
                 ' the Name equals the text so ContainsKey finds duplicates.
-                If Not Me.front.Nodes.ContainsKey(网址) Then
-                    Me.front.Nodes.Add(网址).Name = 网址
+                If Not Me.店铺列表TreeView.Nodes.ContainsKey(网址) Then
+                    Me.店铺列表TreeView.Nodes.Add(网址).Name = 网址
                 End If
-                Me.AddUrlText.ResetText()
-                Me.AddUrlText.Focus()
+                Me.店铺地址TextBox.ResetText()
+                Me.店铺地址TextBox.Focus()
             Catch ex As Exception
                 ' An address the Uri constructor rejects ends up here.
                 MessageBox.Show("请输入有效的网址", "错误的网址", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -214,7 +223,7 @@ Partial Public Class 采集
         End If
     End Sub
     '获取文本中的网址链接
-    Private Sub GetUrlsForFront(ByVal sender As Object, ByVal e As DragEventArgs)
+    Private Sub GetUrlsForFront(ByVal sender As Object, ByVal e As DragEventArgs) Handles 店铺列表TreeView.DragDrop, 单品列表TreeView.DragDrop
         Dim treeView1 As TreeView = DirectCast(sender, TreeView)
 
         If e.Data.GetDataPresent(DataFormats.Text) Then
@@ -233,7 +242,7 @@ Partial Public Class 采集
                     '不合法的跳过
                     If uri1.HostNameType <> UriHostNameType.Unknown Then
                         '只能是http，https，file等才是有效的链接
-                        If treeView1 Is front Then u = [String].Concat(uri1.Scheme, Uri.SchemeDelimiter, uri1.Authority)
+                        If treeView1 Is 店铺列表TreeView Then u = [String].Concat(uri1.Scheme, Uri.SchemeDelimiter, uri1.Authority)
                         If Not treeView1.Nodes.ContainsKey(u) Then
                             treeView1.Nodes.Add(u).Name = u
                         End If
@@ -249,7 +258,7 @@ Partial Public Class 采集
             For m As Integer = 0 To UBound(FilePaths)
                 '如果是文本文件，则判断里面的内容
                 If Path.GetExtension(FilePaths(m)).ToLower = ".txt" Then
-                    Dim s As String() = GM.VTF16(FilePaths(m)).Split(vbCr)
+                    Dim s As String() = VTF16(FilePaths(m)).Split(vbCr)
                     For I As Integer = 0 To UBound(s)
                         '空行跳过
                         If s(I).Trim.Length = 0 Then Continue For
@@ -262,7 +271,7 @@ Partial Public Class 采集
                             '不合法的跳过
                             If uri1.HostNameType <> UriHostNameType.Unknown Then
                                 '只能是http，https，file等才是有效的链接
-                                If treeView1 Is front Then u = [String].Concat(uri1.Scheme, Uri.SchemeDelimiter, uri1.Authority)
+                                If treeView1 Is 店铺列表TreeView Then u = [String].Concat(uri1.Scheme, Uri.SchemeDelimiter, uri1.Authority)
                                 If Not treeView1.Nodes.ContainsKey(u) Then
                                     treeView1.Nodes.Add(u).Name = u
                                 End If
@@ -276,7 +285,7 @@ Partial Public Class 采集
         End If
     End Sub
     '拖放时显示什么样的鼠标
-    Private Sub DragBegin(ByVal sender As Object, ByVal e As DragEventArgs)
+    Private Sub DragBegin(ByVal sender As Object, ByVal e As DragEventArgs) Handles 店铺列表TreeView.DragEnter, 单品列表TreeView.DragEnter
         If e.Data.GetDataPresent(DataFormats.Text) Then
             e.Effect = DragDropEffects.[Copy]
         ElseIf e.Data.GetDataPresent(DataFormats.FileDrop) Then
@@ -290,111 +299,111 @@ Partial Public Class 采集
         End If
     End Sub
     '显示前台列表右键菜单及子菜单
-    Private Sub ShowFrontContextMenu(ByVal sender As Object, ByVal e As CancelEventArgs)
+    Private Sub ShowFrontContextMenu(ByVal sender As Object, ByVal e As CancelEventArgs) Handles ContextMenuStrip1.Opening
         e.Cancel = 前台禁止菜单自动关闭
         ' The source tree is saved in Tag so the menu item handlers know which list the menu was
         ' opened on.
-        ContextMenuFront.Tag = ContextMenuFront.SourceControl
-        Dim t As TreeView = ContextMenuFront.SourceControl
-        ContextMenuRemoveInFront.Enabled = t.SelectedNode IsNot Nothing
-        If t Is front Then
+        ContextMenuStrip1.Tag = ContextMenuStrip1.SourceControl
+        Dim t As TreeView = ContextMenuStrip1.SourceControl
+        移除选择RToolStripMenuItem.Enabled = t.SelectedNode IsNot Nothing
+        If t Is 店铺列表TreeView Then
             If t.SelectedNode IsNot Nothing Then
                 Dim n As TreeNode = t.SelectedNode
-                ToolStripMenuItem43.Enabled = (n.Parent Is Nothing)
-                ToolStripMenuItem60.Enabled = (n.Parent Is Nothing)
+                转到链接TToolStripMenuItem.Enabled = (n.Parent Is Nothing)
+                重试所有失败链接SToolStripMenuItem.Enabled = (n.Parent Is Nothing)
                 ' On the front list, child nodes with image 3 enable this item, while 43 and 60
                 ' are for root nodes only.
-                ToolStripMenuItem6.Enabled = (n.Parent IsNot Nothing) AndAlso (n.ImageIndex = 3)
+                重试采集此链接CToolStripMenuItem.Enabled = (n.Parent IsNot Nothing) AndAlso (n.ImageIndex = 3)
                 n = Nothing
             Else
-                ToolStripMenuItem43.Enabled = False
-                ToolStripMenuItem6.Enabled = False
+                转到链接TToolStripMenuItem.Enabled = False
+                重试采集此链接CToolStripMenuItem.Enabled = False
             End If
         Else
             If t.SelectedNode IsNot Nothing Then
                 Dim n As TreeNode = t.SelectedNode
-                ToolStripMenuItem43.Enabled = True
-                ToolStripMenuItem60.Enabled = True
-                ToolStripMenuItem6.Enabled = (n.ImageIndex = 3)
+                转到链接TToolStripMenuItem.Enabled = True
+                重试所有失败链接SToolStripMenuItem.Enabled = True
+                重试采集此链接CToolStripMenuItem.Enabled = (n.ImageIndex = 3)
                 n = Nothing
             Else
-                ToolStripMenuItem43.Enabled = False
-                ToolStripMenuItem6.Enabled = False
+                转到链接TToolStripMenuItem.Enabled = False
+                重试采集此链接CToolStripMenuItem.Enabled = False
             End If
         End If
     End Sub
     '从列表中移除节点
-    Private Sub RemoveNodeFromLit(ByVal sender As Object, ByVal e As EventArgs)
-        If ContextMenuFront.Tag Is front Then
-            If front.SelectedNode IsNot Nothing Then
-                front.SelectedNode.Remove()
+    Private Sub RemoveNodeFromLit(ByVal sender As Object, ByVal e As EventArgs) Handles 移除选择RToolStripMenuItem.Click
+        If ContextMenuStrip1.Tag Is 店铺列表TreeView Then
+            If 店铺列表TreeView.SelectedNode IsNot Nothing Then
+                店铺列表TreeView.SelectedNode.Remove()
             End If
         Else
-            If later.SelectedNode IsNot Nothing Then
-                later.SelectedNode.Remove()
+            If 单品列表TreeView.SelectedNode IsNot Nothing Then
+                单品列表TreeView.SelectedNode.Remove()
             End If
         End If
     End Sub
     '清空列表
-    Private Sub ClearListNode(ByVal sender As Object, ByVal e As EventArgs)
-        If ContextMenuFront.Tag Is front Then
+    Private Sub ClearListNode(ByVal sender As Object, ByVal e As EventArgs) Handles 移除全部AToolStripMenuItem.Click
+        If ContextMenuStrip1.Tag Is 店铺列表TreeView Then
             If MessageBox.Show("清空已选择的节点吗？", "误操作警告", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.OK Then
-                front.Nodes.Clear()
+                店铺列表TreeView.Nodes.Clear()
             End If
         Else
             If MessageBox.Show("清空已生成的节点吗？", "误操作警告", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.OK Then
-                later.Nodes.Clear()
+                单品列表TreeView.Nodes.Clear()
             End If
         End If
     End Sub
     '打开相应的网页
-    Private Sub OpenNodeText(ByVal sender As Object, ByVal e As EventArgs)
-        If ContextMenuFront.Tag IsNot Nothing Then
+    Private Sub OpenNodeText(ByVal sender As Object, ByVal e As EventArgs) Handles 转到链接TToolStripMenuItem.Click
+        If ContextMenuStrip1.Tag IsNot Nothing Then
             Try
-                System.Diagnostics.Process.Start(DirectCast(ContextMenuFront.Tag, TreeView).SelectedNode.Text)
+                System.Diagnostics.Process.Start(DirectCast(ContextMenuStrip1.Tag, TreeView).SelectedNode.Text)
             Catch ex As Exception
 
             End Try
         End If
     End Sub
     '处理指定的节点
-    Private Sub DoWorkForSelectedNode(sender As Object, e As EventArgs)
+    Private Sub DoWorkForSelectedNode(sender As Object, e As EventArgs) Handles 重试采集此链接CToolStripMenuItem.Click
 
         ' When no node is selected, 前台处理的节点 keeps whatever list it held before.
-        If ContextMenuFront.Tag IsNot Nothing Then
-            Dim tn As TreeNode = DirectCast(ContextMenuFront.Tag, TreeView).SelectedNode
+        If ContextMenuStrip1.Tag IsNot Nothing Then
+            Dim tn As TreeNode = DirectCast(ContextMenuStrip1.Tag, TreeView).SelectedNode
             If tn IsNot Nothing Then
                 前台处理的节点 = New List(Of TreeNode)
                 前台处理的节点.Add(tn)
             End If
         End If
 
-        GM.主窗体().StateLabel.Text = "正在解析数据"
-        GM.主窗体().StateLabel.ToolTipText = "正在解析数据"
-        GM.主窗体().StateLabel.Image = My.Resources.正在处理
+        CUV.StateText.Text = "正在解析数据"
+        CUV.StateText.ToolTipText = "正在解析数据"
+        CUV.StateText.Image = Global.ralrilio.My.Resources.正在处理
 
         Dim thread1 As New Thread(AddressOf StartCheck1)
         ' The data source is read on the UI thread and handed to the worker as its start argument.
-        thread1.Start(Me.数据库存储地址.DataSource)
+        thread1.Start(Me.数据表DataGridView.DataSource)
     End Sub
     '处理所有节点
-    Private Sub DoWorkForAllNode(sender As Object, e As EventArgs)
-        Dim ps As TreeView = ContextMenuFront.SourceControl
+    Private Sub DoWorkForAllNode(sender As Object, e As EventArgs) Handles 重试所有失败链接SToolStripMenuItem.Click
+        Dim ps As TreeView = ContextMenuStrip1.SourceControl
         前台处理的节点 = New List(Of TreeNode)
-        If ps Is front Then
+        If ps Is 店铺列表TreeView Then
             ' The front list is searched at every depth, but the later list only at the top level.
             FindFrontTn(ps.Nodes)
         Else
-            For Each n As TreeNode In later.Nodes
+            For Each n As TreeNode In 单品列表TreeView.Nodes
                 If n.ImageIndex = 3 Then 前台处理的节点.Add(n)
             Next
         End If
-        GM.主窗体().StateLabel.Text = "正在解析数据"
-        GM.主窗体().StateLabel.ToolTipText = "正在解析数据"
-        GM.主窗体().StateLabel.Image = My.Resources.正在处理
+        CUV.StateText.Text = "正在解析数据"
+        CUV.StateText.ToolTipText = "正在解析数据"
+        CUV.StateText.Image = Global.ralrilio.My.Resources.正在处理
 
-        Dim thread1 As New Thread(AddressOf StartCheck2)
-        thread1.Start(Me.数据库存储地址.DataSource)
+        Dim thread1 As New Thread(AddressOf StartCheck1)
+        thread1.Start(Me.数据表DataGridView.DataSource)
     End Sub
     '判断前台是否处于早期，将符合的添加到列表中
     Private Sub FindFrontTn(ByVal tns As TreeNodeCollection)
@@ -408,19 +417,18 @@ Partial Public Class 采集
         Next
     End Sub
     '添加网址 from 生成列表
-    Private Sub AddUrlFromLater(ByVal sender As Object, ByVal e As EventArgs)
-        If AddUrlText1.Text.Trim.Length > 0 Then
-            Dim 网址 As String = AddUrlText1.Text.Trim
+    Private Sub AddUrlFromLater(ByVal sender As Object, ByVal e As EventArgs) Handles 添加单品Button.Click
+        If 单品地址TextBox.Text.Trim.Length > 0 Then
+            Dim 网址 As String = 单品地址TextBox.Text.Trim
             Dim 添加http As Integer = If((网址.Length < 7) OrElse (Not 网址.Substring(0, 7) = "http://"), 1, 0)
             If 添加http Then 网址 = "http://" + 网址
             Try
                 Dim u As New Uri(网址)
-                网址 = String.Concat(u.Scheme, Uri.SchemeDelimiter, u.Authority)
-                If Not later.Nodes.ContainsKey(网址) Then
-                    later.Nodes.Add(网址).Name = 网址
+                If Not 单品列表TreeView.Nodes.ContainsKey(网址) Then
+                    单品列表TreeView.Nodes.Add(网址).Name = 网址
                 End If
-                AddUrlText1.ResetText()
-                AddUrlText1.Focus()
+                单品地址TextBox.ResetText()
+                单品地址TextBox.Focus()
             Catch ex As Exception
                 MessageBox.Show("请输入有效的网址", "错误的网址", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -429,6 +437,6 @@ Partial Public Class 采集
     '是否可以处理
     Public Function 可以处理() As Boolean
         ' Returns true only when the dialog closes with OK.
-        Return 添加界面.ShowDialog = DialogResult.OK
+        Return Global.ralrilio.My.Forms.添加界面.ShowDialog = DialogResult.OK
     End Function
 End Class

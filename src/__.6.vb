@@ -40,24 +40,24 @@ Partial Public NotInheritable Class 采集
 
     Private Sub ShowCMWeb()
         ' When HasCM is false, the panel's visibility and contents stay as they were.
-        If l.dv().HasCM Then
+        If CUV.HasCM Then
             ' The panel is cleared before the browser is added, so repeated calls never stack
             ' several copies of it.
-            stag0.Controls.Clear()
-            stag0.Controls.Add(l.dv().CMWeb)
+            CMPanel.Controls.Clear()
+            CMPanel.Controls.Add(CUV.CMWeb)
             ' The hosted page sets the panel height through an attribute on its body, and the
-            ' attribute name comes from n.ev. If the value is absent or not numeric, stag0 keeps
+            ' attribute name comes from n.ev. If the value is absent or not numeric, CMPanel keeps
             ' its previous height.
-            Dim heightText As String = l.dv().CMWeb.Document.Body.GetAttribute(n.ev(-562525410))
+            Dim heightText As String = CUV.CMWeb.Document.Body.GetAttribute(n.ev(-562525410))
             If Not heightText Is Nothing Then
                 ' CInt rounds to the nearest integer, so "120.6" gives a height of 121.
                 If IsNumeric(heightText) Then
-                    stag0.Height = CInt(heightText)
+                    CMPanel.Height = CInt(heightText)
                 End If
             End If
             ' The panel becomes visible only after the browser is in place and its height is
             ' applied, so it first appears at its final size.
-            stag0.Visible = True
+            CMPanel.Visible = True
         End If
     End Sub
 
@@ -65,11 +65,11 @@ Partial Public NotInheritable Class 采集
 
     ''' <summary>
     ''' The argument only decides between hiding and showing. The browser that gets shown always
-    ''' comes from l.dv(), not from this parameter.
+    ''' comes from CUV, not from this parameter.
     ''' </summary>
     Private Sub UpdateCMPanel(ByVal browser As Form1.EWebBrowser)
         If browser Is Nothing Then
-            stag0.Visible = False
+            CMPanel.Visible = False
         Else
             ShowCMWeb()
         End If
@@ -122,6 +122,16 @@ Partial Public NotInheritable Class 采集
         Public PicWidth As String = String.Empty
         Public PicHeight As String = String.Empty
         Public PicFileSize As String = String.Empty
+        Public 宝贝地址 As String = String.Empty
+        Public 网店地址 As String = String.Empty
+        Public 添加时间 As String = String.Empty
+        Public 来源地址 As String = String.Empty
+        Public 详情地址 As String = String.Empty
+        Public 原始网店地址 As String = String.Empty
+        Public 价格 As String = String.Empty
+        Public 原始宝贝名 As String = String.Empty
+        Public 宝贝名称 As String = String.Empty
+        Public 采集 As String = String.Empty
 
 #End Region
 

@@ -19,11 +19,11 @@ Partial Public NotInheritable Class 采集
     Friend WithEvents ToolStripMenuItem4 As ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
 
-    Public Event 采集完毕 As 采集完毕EventHandler
+    Public Event 采集完毕 As NoArgsCallback
 
-    Private Sub 加载标记ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        加载提示.Visible = True
-        加载标记ToolStripMenuItem.Enabled = False
+    Private Sub 加载标记ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 加载类目Button.Click
+        加载类目Label.Visible = True
+        加载类目Button.Enabled = False
         设置状态("*", True, -1, -1)
         Dim __thread As New Thread(AddressOf get加载标记)
         __thread.Start()
@@ -38,7 +38,7 @@ Partial Public NotInheritable Class 采集
 
         ' Invoke runs the tree update on the UI thread and blocks this worker until that update
         ' finishes.
-        Me.Invoke(New Delegate_加载标记xml(AddressOf 加载标记xml), __nodes)
+        Me.Invoke(New XmlNodesCallback(AddressOf 加载标记xml), __nodes)
     End Sub
     Private Sub 加载标记xml(ByVal 数据 As XmlNodeList)
         ' The menu item is re-enabled only when nothing came back, so the load can be retried.
@@ -48,16 +48,16 @@ Partial Public NotInheritable Class 采集
             Dim __node As XmlNode
             Dim __tn As TreeNode
             For Each __node In 数据
-                __tn = TV_标记.Nodes.Add(__node.InnerText)
+                __tn = 类目列表TreeView.Nodes.Add(__node.InnerText)
                 __tn.Tag = "标记选择:" & __node.Attributes("value").Value
                 ' The "loading" placeholder child makes the node expandable. TV_标记_BeforeExpand
                 ' treats it as the signal that the children have not been fetched yet.
                 __tn.Nodes.Add("*").Name = "loading"
             Next
         Else
-            加载标记ToolStripMenuItem.Enabled = True
+            加载类目Button.Enabled = True
         End If
-        加载提示.Visible = False
+        加载类目Label.Visible = False
         设置状态("", False, -1, -1)
     End Sub
     Private Sub 加载标记(ByVal 数据 As ArrayList, ByVal 父节点 As TreeNode)
@@ -75,7 +75,7 @@ Partial Public NotInheritable Class 采集
             If CType(数据(0), Hashtable).Count > 0 Then
                 ' The body is wrapped in brackets to make it a JSON array, then in a body element
                 ' so that body/jsonType can be selected.
-                __xd = Json转Xml("<body>[" & CType(数据(0), Hashtable)("body") & "]</body>") 'DOM模式
+                __xd = JsonToXml("<body>[" & CType(数据(0), Hashtable)("body") & "]</body>") 'DOM模式
 
                 __nodes = __xd.SelectNodes("body/jsonType")
 
@@ -103,15 +103,15 @@ Partial Public NotInheritable Class 采集
             MessageBox.Show("标记数加载失败，请检查是否登录淘宝或者网络！", "失败", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
-        加载提示.Visible = False
+        加载类目Label.Visible = False
         设置状态("", False, -1, -1)
     End Sub
 
     Public Sub 加载标记(ByVal 父节点 As TreeNode)
-        Dim __json As String = 获取网页(CStr(父节点.Tag), Nothing, Nothing, Nothing, True, False, Nothing)
+        Dim __json As String = GetWebPage(CStr(父节点.Tag), Nothing, Nothing, Nothing, True, False, Nothing)
         Dim __arry As Json对象 = New Json对象(__json)
         Dim __data As ArrayList = __arry.序列化()
-        Dim __d As New Delegate_加载标记(AddressOf 加载标记)
+        Dim __d As New ListNodeCallback(AddressOf 加载标记)
         ' In VB an upper bound of 1 gives two slots. Their order must match the delegate's
         ' parameters: data, then parent node.
         Dim __obj(1) As Object
@@ -121,18 +121,43 @@ Partial Public NotInheritable Class 采集
 
         Me.Invoke(__d, __obj)
     End Sub
-    Private Sub TV_标记_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub TV_标记_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles 类目列表TreeView.BeforeExpand
 
         ' Only nodes still holding the placeholder start a fetch, so expanding an already loaded
         ' node costs nothing.
         If e.Node.Nodes.ContainsKey("loading") Then
-            加载提示.Visible = True
+            加载类目Label.Visible = True
             设置状态("*", True, -1, -1)
-            Dim __thread As New Thread(AddressOf get加载子标记)
+            Dim __thread As New Thread(AddressOf 加载标记)
             __thread.Start(e.Node)
         End If
 
     End Sub
+
+    Private ReadOnly Property 采集方式 As Integer
+        Get
+            Return TabControl2.SelectedIndex
+        End Get
+    End Property
+
+    Private Function 登录() As Boolean
+        CUV.SendMessage(Global.ralrilio.My.Resources.ck_CmdReLogin & xyt_sf)
+        Return xyt_login
+    End Function
+
+    Private Function 创建数据表() As DataTable
+        Dim __dt As New DataTable
+        __dt.Columns.Add("选择", GetType(Boolean))
+        For Each __name As String In New String() {"宝贝ID", "卖家店铺", "宝贝标题", "宝贝类型", "掌柜旺旺", "跟踪客服", "后台类目", "一口价", "秒杀价", "时间安排", "安排备注", "及时下架", _
+                                          "上下架时间", "放入仓库", "有效期", "新-旧", "闪电发货", "橱窗推荐", "加入会员打折", "有无发票", "描述内容", "描述图路径", "描述图文件名", "产品图片", _
+                                          "颜色图片", "付款方式拍下减库存", "付款方式款到发货", "其它", "标准物流运费承担", "重量选项", "主图说明", "主图路径", "宝贝数量", "销售属性共享", _
+                                          "以下特性商城不认可", "类目属性", "品牌", "售后2", "退换货承诺", "物流时效跟不上", "物流突发疫情", "物流体积约为标准体积", "买家上传照片", "质量处罚", _
+                                          "信誉退货", "保证五个七天退换", "描述不符处罚", "不合理要求", "运费处罚", "纠纷处理", "DSR低于所在分组平均值", "保存时校对宝贝属性", "特色功能", "宝贝属性", _
+                                          "展会信息", "物流费用计算方式", "物流费用", "钻石展位", "旺铺推荐版位", "宝贝卖点", "FileDir", "压缩包分卷列表", "附件列表", "图片路径", "图片描述"}
+            __dt.Columns.Add(__name)
+        Next
+        Return __dt
+    End Function
 
     Private Sub 开始采集_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim __dt As DataTable
@@ -141,7 +166,7 @@ Partial Public NotInheritable Class 采集
         Dim __header As String
 
         ' If the user declines the login prompt, or login fails, nothing starts.
-        If Not 已登录 Then
+        If Not xyt_login Then
             If MessageBox.Show("", "", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
                 If Not 登录() Then
                     Exit Sub
@@ -153,70 +178,70 @@ Partial Public NotInheritable Class 采集
 
         ' The button caption doubles as the run state. "定时开始" means idle; any other caption makes
         ' this click a stop request.
-        If MeNow.按钮定时采集.Text = "定时开始" Then
+        If CUV.开始采集ToolStripButton.Text = "定时开始" Then
             停止采集 = False
-            TV_标记.Focus()
+            类目列表TreeView.Focus()
             ' Each mode needs its own source to be non-empty. The check runs before the grid is
             ' reset, so a refused start keeps the old results.
             Select Case 采集方式
                 Case 0
-                    If TV_列表1.Nodes.Count = 0 Then
+                    If 店铺列表TreeView.Nodes.Count = 0 Then
                         MessageBox.Show("", "定时开始", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                 Case 1
-                    If TV_列表2.Nodes.Count = 0 Then
+                    If 单品列表TreeView.Nodes.Count = 0 Then
                         MessageBox.Show("", "定时开始", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                 Case 2
-                    If TV_标记.SelectedNode Is Nothing Then
+                    If 类目列表TreeView.SelectedNode Is Nothing Then
                         MessageBox.Show("", "定时开始", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
             End Select
             设置状态("", True, -1, -1)
             __dt = 创建数据表()
-            DGV_数据.DataSource = __dt
-            For __i = 0 To DGV_数据.ColumnCount - 1
-                __header = DGV_数据.Columns(__i).HeaderText
+            数据表DataGridView.DataSource = __dt
+            For __i = 0 To 数据表DataGridView.ColumnCount - 1
+                __header = 数据表DataGridView.Columns(__i).HeaderText
                 ' Columns with the listed headers stay visible with weight 10. All others are
                 ' hidden and get weight 1.
                 If __header = "" OrElse __header = "" OrElse __header = "" OrElse __header = "" OrElse __header = "" OrElse __header = "" Then
-                    DGV_数据.Columns(__i).FillWeight = 10
+                    数据表DataGridView.Columns(__i).FillWeight = 10
                 Else
-                    DGV_数据.Columns(__i).Visible = False
-                    DGV_数据.Columns(__i).FillWeight = 1
+                    数据表DataGridView.Columns(__i).Visible = False
+                    数据表DataGridView.Columns(__i).FillWeight = 1
                 End If
             Next
             采集中 = True
-            DGV_数据.Columns(0).Width = 35
-            DGV_数据.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            DGV_数据.Columns(1).FillWeight = 40
+            数据表DataGridView.Columns(0).Width = 35
+            数据表DataGridView.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+            数据表DataGridView.Columns(1).FillWeight = 40
             设置状态("", True, -1, -1)
-            采集结果 = New List(Of Dictionary(Of String, String))
+            imageQueue = New List(Of Dictionary(Of String, String))
             ' 采集线程 switches on 采集方式 again. The argument must therefore be a TreeNodeCollection for
             ' modes 0 and 1, and a tag string for mode 2.
             __thread = New Thread(AddressOf 采集线程)
             Select Case 采集方式
                 Case 0
-                    __thread.Start(TV_列表1.Nodes)
+                    __thread.Start(店铺列表TreeView.Nodes)
                 Case 1
-                    __thread.Start(TV_列表2.Nodes)
+                    __thread.Start(单品列表TreeView.Nodes)
                 Case 2
-                    __thread.Start(TV_标记.SelectedNode.Tag)
+                    __thread.Start(类目列表TreeView.SelectedNode.Tag)
             End Select
-            MeNow.按钮定时采集.Text = "停止采集"
-            MeNow.按钮定时采集.ToolTipText = "停止采集"
-            MeNow.按钮定时采集.Image = Global.ralrilio.My.Resources.Resources.采集提示
+            CUV.开始采集ToolStripButton.Text = "停止采集"
+            CUV.开始采集ToolStripButton.ToolTipText = "停止采集"
+            CUV.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.采集提示
         Else
-            MeNow.按钮定时采集.Text = "定时开始"
-            MeNow.按钮定时采集.ToolTipText = "开始采集"
-            MeNow.按钮定时采集.Image = Global.ralrilio.My.Resources.Resources.播放
+            CUV.开始采集ToolStripButton.Text = "定时开始"
+            CUV.开始采集ToolStripButton.ToolTipText = "开始采集"
+            CUV.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.播放
             ' The button is disabled after a stop request and stays disabled until 重置采集按钮 runs.
             ' This keeps a new run from starting while the worker is still finishing its current
             ' item.
-            MeNow.按钮定时采集.Enabled = False
+            CUV.开始采集ToolStripButton.Enabled = False
             停止采集 = True
         End If
     End Sub
@@ -227,27 +252,27 @@ Partial Public NotInheritable Class 采集
             Me.Invoke(New MethodInvoker(AddressOf 重置采集按钮))
         Else
             采集中 = False
-            MeNow.按钮定时采集.Text = "定时开始"
-            MeNow.按钮定时采集.Image = Global.ralrilio.My.Resources.Resources.播放
-            MeNow.按钮定时采集.ToolTipText = String.Empty
-            MeNow.按钮定时采集.Enabled = True
+            CUV.开始采集ToolStripButton.Text = "定时开始"
+            CUV.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.播放
+            CUV.开始采集ToolStripButton.ToolTipText = String.Empty
+            CUV.开始采集ToolStripButton.Enabled = True
         End If
     End Sub
 
     Private Sub 采集线程(ByVal v As Object)
         Select Case 采集方式
             Case 0
-                采集节点列表(CType(v, TreeNodeCollection), CType(DGV_数据.DataSource, DataTable))
+                采集节点列表(CType(v, TreeNodeCollection), CType(数据表DataGridView.DataSource, DataTable))
             Case 1
-                采集文本列表(CType(v, TreeNodeCollection), CType(DGV_数据.DataSource, DataTable))
+                采集文本列表(CType(v, TreeNodeCollection), CType(数据表DataGridView.DataSource, DataTable))
             Case 2
-                采集单个(CStr(v), DGV_数据.DataSource)
+                采集单个(CStr(v), 数据表DataGridView.DataSource)
         End Select
     End Sub
 
     Private Sub 采集文本列表(ByVal 列表 As TreeNodeCollection, ByVal 表 As DataTable)
         Dim __count As Integer
-        Dim __helper As New 采集助手()
+        Dim __helper As New HttpHelper()
         Dim __md5 As New MD5CryptoServiceProvider()
         设置状态("", False, 0, 列表.Count)
         Dim __row As DataRow
@@ -262,11 +287,11 @@ Partial Public NotInheritable Class 采集
             设置节点状态(__node, 1)
             ' The total number of attempts is ReDoCnt + 1. For example, ReDoCnt 2 gives 3 tries
             ' before the node is marked failed (status 3).
-            __retry = 程序配置.读取().ReDoCnt
+            __retry = Global.ralrilio.My.Settings.ReDoCnt
             Do
-                __row = 采集文本(__node.Text, 表, Nothing, __md5, __helper)
+                __row = CollectItem(__node.Text, 表, Nothing, __md5, __helper)
                 If __row IsNot Nothing Then
-                    添加数据行(__row)
+                    AddRow(__row)
                     设置节点状态(__node, 2)
                     设置状态("", False, __count, -1)
                     If 停止采集 Then Exit For
@@ -292,7 +317,7 @@ Partial Public NotInheritable Class 采集
     End Sub
 
     Private Sub 采集节点列表(ByVal 列表 As TreeNodeCollection, ByVal 表 As DataTable)
-        Dim __helper As New 采集助手()
+        Dim __helper As New HttpHelper()
         Dim __md5 As New MD5CryptoServiceProvider()
         设置状态("", False, -1, -1)
         Dim __node As TreeNode

@@ -1,0 +1,3 @@
+Public Class 添加界面
+
+End Class
