@@ -11,7 +11,7 @@ Imports System.Resources
 Imports System.Text
 Imports System.Threading
 
-Module StubServer
+Public Module StubServer
 
     Private R As ResourceManager
     Private ReadOnly Utf8 As New UTF8Encoding(False)
