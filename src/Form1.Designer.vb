@@ -104,7 +104,7 @@ Partial Class Form1
         Me.开始采集ToolStripButton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.开始采集ToolStripButton.Name = "开始采集ToolStripButton"
         Me.开始采集ToolStripButton.Size = New System.Drawing.Size(66, 57)
-        Me.开始采集ToolStripButton.Text = "开始采集"
+        Me.开始采集ToolStripButton.Text = "定时开始"
         Me.开始采集ToolStripButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.开始采集ToolStripButton.Visible = False
         '

@@ -142,3 +142,10 @@ Public Class Pages
         _web.Close()
     End Sub
 End Class
+
+Public Module Events
+    ' Raises a control's protected On… method, as the user's mouse or drag would.
+    Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {args.GetType()}, Nothing).Invoke(target, New Object() {args})
+    End Sub
+End Module
