@@ -117,7 +117,7 @@ Public Class Pages
         While _web.IsListening
             Try
                 Dim c As HttpListenerContext = _web.GetContext()
-                Dim url As String = c.Request.Url.ToString()
+                Dim url As String = If(c.Request.RawUrl.StartsWith("http"), c.Request.RawUrl, c.Request.Url.ToString())
                 SyncLock Hits
                     Hits(url) = If(Hits.ContainsKey(url), Hits(url), 0) + 1
                 End SyncLock
