@@ -468,7 +468,7 @@ Partial Public NotInheritable Class 采集
     Private Sub dgvItems_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs) Handles 数据表DataGridView.RowPostPaint
         ' Draws a 1-based row number 15 px in from the row's left edge, roughly centred
         ' vertically (6 px above the midpoint).
-        e.Graphics.DrawString((e.RowIndex + 1).ToString(), e.InheritedRowStyle.Font, New SolidBrush(数据表DataGridView.RowHeadersDefaultCellStyle.ForeColor), CSng(e.RowBounds.Location.X + 15), CSng(e.RowBounds.Location.Y + (e.RowBounds.Height / 2) - 6))
+        e.Graphics.DrawString((e.RowIndex + 1).ToString(), If(e.InheritedRowStyle.Font, 数据表DataGridView.Font), New SolidBrush(数据表DataGridView.RowHeadersDefaultCellStyle.ForeColor), CSng(e.RowBounds.Location.X + 15), CSng(e.RowBounds.Location.Y + (e.RowBounds.Height / 2) - 6))
     End Sub
 #End Region
 End Class
