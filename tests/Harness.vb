@@ -52,7 +52,9 @@ Public Module Harness
                                     If fm.Modal AndAlso fm.Visible Then
                                         Dim fi As FieldInfo = fm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                         seen.Add(fm.Text & "|" & If(fi Is Nothing, String.Empty, CStr(fi.GetValue(fm))))
-                                        fm.DialogResult = answer
+                                        ' a file dialog answers OK only through its own Save/Open button
+                                        Dim b As Button = fm.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text = "Save" OrElse x.Text = "Open")
+                                        If b Is Nothing OrElse answer <> DialogResult.OK Then fm.DialogResult = answer Else b.PerformClick()
                                     End If
                                 Next
                             End Sub

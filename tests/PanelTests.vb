@@ -39,33 +39,15 @@ Public Module PanelKit
         Return p.数据表DataGridView.DataSource
     End Function
 
-    ' Like Boxes, but a file dialog is answered with its own Save/Open button, so it keeps the FileName set before.
-    Public Function Answer(ByVal action As Action) As List(Of String)
-        Dim seen As New List(Of String)
-        Dim tm As New Windows.Forms.Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                    If Not (fm.Modal AndAlso fm.Visible) Then Continue For
-                                    Dim fi As FieldInfo = fm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                    seen.Add(fm.Text & "|" & If(fi Is Nothing, String.Empty, CStr(fi.GetValue(fm))))
-                                    Dim b As Button = fm.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text = "Save" OrElse x.Text = "Open")
-                                    If b Is Nothing Then fm.DialogResult = DialogResult.OK Else b.PerformClick()
-                                Next
-                            End Sub
-        tm.Start()
-        Try
-            action()
-        Finally
-            tm.Dispose()
-        End Try
-        Return seen
-    End Function
-
     ' A right-click as X11 delivers it (WM_CONTEXTMENU): opens the control's ContextMenuStrip with SourceControl set.
     Public Sub RightClick(ByVal c As Control)
         Dim pt As Point = c.PointToScreen(New Point(5, 5))
         GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {Message.Create(c.Handle, &H7B, c.Handle, New IntPtr((pt.Y << 16) Or pt.X))})
     End Sub
+
+    Public Function Texts(ByVal tv As TreeView) As String()
+        Return tv.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
+    End Function
 
     Public Function Md5Name(ByVal url As String) As String
         Return BitConverter.ToString(MD5.Create().ComputeHash(Encoding.UTF8.GetBytes(url))).Replace("-", String.Empty).ToLower()
@@ -82,7 +64,7 @@ Public Class PanelTests
             p.店铺地址TextBox.Text = "shop.test/list.htm?x=" & i
             p.添加店铺Button.PerformClick()
         Next
-        Assert.Equal({"http://shop.test"}, p.店铺列表TreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        Assert.Equal({"http://shop.test"}, Texts(p.店铺列表TreeView))
         Assert.Equal(String.Empty, p.店铺地址TextBox.Text)
     End Sub
 
@@ -93,7 +75,7 @@ Public Class PanelTests
         p.TabControl2.SelectedIndex = 1
         p.单品地址TextBox.Text = "item.test/item.htm?id=7"
         p.添加单品Button.PerformClick()
-        Assert.Equal({"http://item.test/item.htm?id=7"}, p.单品列表TreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        Assert.Equal({"http://item.test/item.htm?id=7"}, Texts(p.单品列表TreeView))
         Assert.Equal(String.Empty, p.单品地址TextBox.Text)
     End Sub
 
@@ -105,8 +87,8 @@ Public Class PanelTests
         File.WriteAllText(txt, "item.test/item.htm?id=1" & vbCrLf & vbCrLf & "http://item.test/item.htm?id=2", Encoding.Unicode)
         Raise(p.店铺列表TreeView, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.Text, "a.test/x.htm" & vbCr & "b.test" & vbCr & "a.test"), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
         Raise(p.单品列表TreeView, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {txt}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
-        Assert.Equal({"http://a.test", "http://b.test"}, p.店铺列表TreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
-        Assert.Equal({"http://item.test/item.htm?id=1", "http://item.test/item.htm?id=2"}, p.单品列表TreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        Assert.Equal({"http://a.test", "http://b.test"}, Texts(p.店铺列表TreeView))
+        Assert.Equal({"http://item.test/item.htm?id=1", "http://item.test/item.htm?id=2"}, Texts(p.单品列表TreeView))
     End Sub
 
     ' Job 19: List menu
@@ -246,7 +228,7 @@ Public Class PanelTests
             Dim csv As String = Path.Combine(Path.GetTempPath(), "panel-export.csv")
             File.Delete(csv)
             p.SaveFileDialog1.FileName = csv
-            Answer(Sub() f.导出CSVToolStripButton.PerformClick())
+            Boxes(Sub() f.导出CSVToolStripButton.PerformClick())
             Dim lines As String() = File.ReadAllText(csv, Encoding.Unicode).Split({vbCrLf}, StringSplitOptions.None)
             Assert.Equal("#表格数据", lines(0))
             Assert.Equal(5, lines.Length)
@@ -280,7 +262,7 @@ Public Class PanelTests
             Dim t As DataTable = Collect(f, p, Serve(pages, "1", "A", "1"))
             t.Rows(0)("选择") = True
             p.openfd采集.FileName = htm
-            Dim seen As List(Of String) = Answer(Sub() p.btn采集_CJB_BatchCJChoiced.PerformClick())
+            Dim seen As List(Of String) = Boxes(Sub() p.btn采集_CJB_BatchCJChoiced.PerformClick())
             Assert.Equal("错误|采集完毕。", seen.Last())
         End Using
     End Sub

@@ -6,27 +6,15 @@ Imports System.Xml
 Public Class RulesTests
     Private Const U As String = "http://item.test/item.htm?id="
 
-    ' An item page as CollectItem reads it: JSON for JsonToXml, one field a line for its regexes.
-    Private Shared Function Page(ByVal id As String, ByVal ParamArray lines As String()) As String
-        Return "{" & If(id Is Nothing, "", "baobeiid:'" & id & "'," & vbLf) & String.Join("," & vbLf, lines) & "}"
-    End Function
-
     ' A collection run in item mode over the addresses with the given ReDoCnt, waited for to its end.
     Private Shared Function Collect(ByVal redo As Byte, ByVal ParamArray urls As String()) As 采集
         Dim f As Form1 = NewMain()
         Dim p As 采集 = NewPanel(f)
-        p.TabControl2.SelectedIndex = 1
-        For Each s As String In urls
-            p.单品列表TreeView.Nodes.Add(s)
-        Next
         Dim old As Byte = Global.ralrilio.My.Settings.ReDoCnt
         Global.ralrilio.My.Settings.ReDoCnt = redo
-        xyt_login = True
         Try
-            f.开始采集ToolStripButton.PerformButtonClick()
-            Pump(Function() f.开始采集ToolStripButton.Text = "定时开始" AndAlso f.开始采集ToolStripButton.Enabled, 60)
+            PanelKit.Collect(f, p, urls)
         Finally
-            xyt_login = False
             Global.ralrilio.My.Settings.ReDoCnt = old
         End Try
         Assert.Equal("定时开始", f.开始采集ToolStripButton.Text)
@@ -43,37 +31,13 @@ Public Class RulesTests
         Return p.单品列表TreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.ImageIndex).ToArray()
     End Function
 
-    Private Shared Function Texts(ByVal tv As TreeView) As String()
-        Return tv.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
-    End Function
-
-    ' Mono's file dialog is a modal Form that only a click on its Save button (AcceptButton) answers with OK.
-    Private Shared Sub Save(ByVal action As Action)
-        Dim tm As New Windows.Forms.Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim fm As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x.AcceptButton IsNot Nothing)
-                                If fm IsNot Nothing Then tm.Stop() : fm.AcceptButton.PerformClick()
-                            End Sub
-        tm.Start()
-        Try
-            action()
-        Finally
-            tm.Dispose()
-        End Try
-    End Sub
-
-    ' A right click: WM_CONTEXTMENU opens the control's ContextMenuStrip with the control as SourceControl.
-    Private Shared Sub RightClick(ByVal c As Control)
-        c.GetType().GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {Message.Create(c.Handle, &H7B, c.Handle, New IntPtr(-1))})
-    End Sub
-
     <Fact>
     Public Sub CollectItemPriceFallsBackToCurrentPriceThenTPriceLowEndElseDropsTheItem()
         Using pages As New Pages()
-            pages.Content(U & "1") = Page("1", "price:'12.50'", "tPrice:'1-2'")
-            pages.Content(U & "2") = Page("2", "h:'<input name=""current_price"" value=""9.90"">'", "tPrice:'1-2'")
-            pages.Content(U & "3") = Page("3", "tPrice:' 10.00-20.00 '")
-            pages.Content(U & "4") = Page("4", "title:'x'")
+            pages.Content(U & "1") = ItemPage("baobeiid:'1'", "price:'12.50'", "tPrice:'1-2'")
+            pages.Content(U & "2") = ItemPage("baobeiid:'2'", "h:'<input name=""current_price"" value=""9.90"">'", "tPrice:'1-2'")
+            pages.Content(U & "3") = ItemPage("baobeiid:'3'", "tPrice:' 10.00-20.00 '")
+            pages.Content(U & "4") = ItemPage("baobeiid:'4'", "title:'x'")
             Dim p As 采集 = Collect(0, U & "1", U & "2", U & "3", U & "4")
             Assert.Equal("12.50", Cell(p, "1", "一口价"))
             Assert.Equal("9.90", Cell(p, "2", "一口价"))
@@ -88,8 +52,8 @@ Public Class RulesTests
     Public Sub ItemsYieldingNoRowAreAskedReDoCntPlusOneTimesThenMarkedFailed()
         Using pages As New Pages()
             pages.Content(U & "2") = "not json"
-            pages.Content(U & "3") = Page(Nothing, "title:'t'", "price:'1'")
-            pages.Content(U & "4") = Page("4", "price:'1'")
+            pages.Content(U & "3") = ItemPage("title:'t'", "price:'1'")
+            pages.Content(U & "4") = ItemPage("baobeiid:'4'", "price:'1'")
             Dim p As 采集 = Collect(2, U & "1", U & "2", U & "3", U & "4")
             Assert.Equal({3, 3, 3, 1}, {1, 2, 3, 4}.Select(Function(i) pages.HitCount(U & i)).ToArray())
             Assert.Equal({3, 3, 3, 2}, Icons(p))
@@ -100,9 +64,9 @@ Public Class RulesTests
     <Fact>
     Public Sub CollectItemTrimsOneSlashEachEndOfTheTitleAndSaysNullForNone()
         Using pages As New Pages()
-            pages.Content(U & "1") = Page("1", "title:'/Hat/'", "price:'1'")
-            pages.Content(U & "2") = Page("2", "title:'//a/b//'", "price:'1'")
-            pages.Content(U & "3") = Page("3", "title:''", "price:'1'")
+            pages.Content(U & "1") = ItemPage("baobeiid:'1'", "title:'/Hat/'", "price:'1'")
+            pages.Content(U & "2") = ItemPage("baobeiid:'2'", "title:'//a/b//'", "price:'1'")
+            pages.Content(U & "3") = ItemPage("baobeiid:'3'", "title:''", "price:'1'")
             Dim p As 采集 = Collect(0, U & "1", U & "2", U & "3")
             Assert.Equal("Hat", Cell(p, "1", "宝贝标题"))
             Assert.Equal("/a/b/", Cell(p, "2", "宝贝标题"))
@@ -114,9 +78,9 @@ Public Class RulesTests
     <Fact>
     Public Sub CollectItemPairsSalePropsOnlyWhenCountsAgree()
         Using pages As New Pages()
-            pages.Content(U & "1") = Page("1", "price:'1'", """skuProps"":[{propertyName:""/颜色/"",values:[{name:""红""}]},{propertyName:""尺码"",values:[{name:""L""}]}]")
-            pages.Content(U & "2") = Page("2", "price:'1'", """skuProps"":[{propertyName:""色"",values:[{name:""红""},{name:""蓝""}]}]")
-            pages.Content(U & "3") = Page("3", "price:'1'")
+            pages.Content(U & "1") = ItemPage("baobeiid:'1'", "price:'1'", """skuProps"":[{propertyName:""/颜色/"",values:[{name:""红""}]},{propertyName:""尺码"",values:[{name:""L""}]}]")
+            pages.Content(U & "2") = ItemPage("baobeiid:'2'", "price:'1'", """skuProps"":[{propertyName:""色"",values:[{name:""红""},{name:""蓝""}]}]")
+            pages.Content(U & "3") = ItemPage("baobeiid:'3'", "price:'1'")
             Dim p As 采集 = Collect(0, U & "1", U & "2", U & "3")
             Assert.Equal("红^颜色/L^尺码/", Cell(p, "1", "销售属性共享"))
             Assert.Equal("", Cell(p, "2", "销售属性共享"))
@@ -128,7 +92,7 @@ Public Class RulesTests
     <Fact>
     Public Sub CollectItemNamesMainImagesByMd5OfTheCutAddressAndIndex()
         Using pages As New Pages()
-            pages.Content(U & "1") = Page("1", "price:'1'", "prop:[{'@valueUrl':'http://img.test/a.jpg_60x60.jpg'},{'@x':'1'},{'@imgUrl':'http://img.test/b.png'}]")
+            pages.Content(U & "1") = ItemPage("baobeiid:'1'", "price:'1'", "prop:[{'@valueUrl':'http://img.test/a.jpg_60x60.jpg'},{'@x':'1'},{'@imgUrl':'http://img.test/b.png'}]")
             Dim p As 采集 = Collect(0, U & "1")
             Assert.Equal("ac1a44de0a238e0ed1d5e023814d0eab_0.jpg|5f54c484cf957c87edcf51229485892e_2.jpg|", Cell(p, "1", "主图说明"))
             Assert.Equal("items/images/items/images/", Cell(p, "1", "主图路径"))
@@ -139,8 +103,8 @@ Public Class RulesTests
     <Fact>
     Public Sub ExportWritesCheckedRowsQuotesListedColumnsAndCopiesNoPartFromOutsideDowns()
         Using pages As New Pages()
-            pages.Content(U & "1") = Page("1", "title:'say ""hi""'", "price:'1'")
-            pages.Content(U & "2") = Page("2", "price:'2'")
+            pages.Content(U & "1") = ItemPage("baobeiid:'1'", "title:'say ""hi""'", "price:'1'")
+            pages.Content(U & "2") = ItemPage("baobeiid:'2'", "price:'2'")
             Dim p As 采集 = Collect(0, U & "1", U & "2")
             Dim t As DataTable = CType(p.数据表DataGridView.DataSource, DataTable)
             Dim downs As String = Application.StartupPath & "\Downs\"
@@ -156,7 +120,7 @@ Public Class RulesTests
                 t.Rows(0)("卖家店铺") = "s""1"
                 t.Rows(0)("压缩包分卷列表") = "ok.txt," & esc
                 p.SaveFileDialog1.FileName = Path.Combine(dir, "o.csv")
-                Save(Sub() CUV.导出CSVToolStripButton.PerformClick())
+                Boxes(Sub() CUV.导出CSVToolStripButton.PerformClick())
                 Dim lines As String() = Split(File.ReadAllText(Path.Combine(dir, "o.csv"), Encoding.Unicode), vbCrLf)
                 Assert.Equal(5, lines.Length)
                 Assert.Equal("#表格数据", lines(0))
