@@ -233,7 +233,7 @@ Public Class Form1
                     IsLogined = False
                     If xyt_login Then
                         登录状态ToolStripStatusLabel.Image = ImageList1.Images(1)
-                        登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {"|"c})(0) & My.Resources.LoginState
+                        登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {CChar(vbTab)})(0) & My.Resources.LoginState
                         登录状态ToolStripStatusLabel.IsLink = True
                         Exit Sub
                     End If
@@ -250,7 +250,7 @@ Public Class Form1
                     loading.Visible = False
                     StateText.Text = "提示信息"
                     登录状态ToolStripStatusLabel.Image = ImageList1.Images(1)
-                    登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {"|"c})(0) & My.Resources.LoginState
+                    登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {CChar(vbTab)})(0) & My.Resources.LoginState
                     登录状态ToolStripStatusLabel.IsLink = True
 
                     AutoLoginTime.Start()
@@ -289,10 +289,10 @@ Public Class Form1
         If T = MyClient.TState.连接断开 Then
 
             登录状态ToolStripStatusLabel.Image = ImageList1.Images(2)
-            登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {"|"c})(0) & My.Resources.NoLoginStateErr
+            登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {CChar(vbTab)})(0) & My.Resources.NoLoginStateErr
         ElseIf xyt_login AndAlso T = MyClient.TState.连接成功 Then
             登录状态ToolStripStatusLabel.Image = ImageList1.Images(1)
-            登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {"|"c})(0) & My.Resources.LoginState
+            登录状态ToolStripStatusLabel.Text = xyt_sf.Split(New Char() {CChar(vbTab)})(0) & My.Resources.LoginState
         End If
     End Sub
 

@@ -237,10 +237,10 @@ Partial Public NotInheritable Class 采集
                         If Not node Is Nothing Then
                             .详情地址 = node.Attributes("v").Value.Trim
                             Dim as网址 As Integer = .详情地址.IndexOf(".jpg")
-                            If .详情地址.IndexOf(".gif") > 0 AndAlso .详情地址.IndexOf(".gif") < as网址 Then
+                            If .详情地址.IndexOf(".gif") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".gif") < as网址) Then
                                 as网址 = .详情地址.IndexOf(".gif")
                             End If
-                            If .详情地址.IndexOf(".png") > 0 AndAlso .详情地址.IndexOf(".png") < as网址 Then
+                            If .详情地址.IndexOf(".png") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".png") < as网址) Then
                                 as网址 = .详情地址.IndexOf(".png")
                             End If
                             .详情地址 = .详情地址.Substring(0, as网址 + 4)
@@ -295,10 +295,10 @@ Partial Public NotInheritable Class 采集
                         If Not node Is Nothing Then
                             .详情地址 = node.Attributes("data-clk").Value.Trim
                             Dim as网址 As Integer = .详情地址.IndexOf(".jpg")
-                            If .详情地址.IndexOf(".gif") > 0 AndAlso .详情地址.IndexOf(".gif") < as网址 Then
+                            If .详情地址.IndexOf(".gif") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".gif") < as网址) Then
                                 as网址 = .详情地址.IndexOf(".gif")
                             End If
-                            If .详情地址.IndexOf(".png") > 0 AndAlso .详情地址.IndexOf(".png") < as网址 Then
+                            If .详情地址.IndexOf(".png") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".png") < as网址) Then
                                 as网址 = .详情地址.IndexOf(".png")
                             End If
                             .详情地址 = .详情地址.Substring(0, as网址 + 4)

@@ -35,6 +35,9 @@ Public Module 全局模块
             Using resp As WebResponse = req.GetResponse(), reader As New StreamReader(resp.GetResponseStream(), encoding)
                 Return reader.ReadToEnd()
             End Using
+        Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Return String.Empty
         Catch ex As Exception
             Return String.Empty
         End Try

@@ -360,7 +360,7 @@ Public Class MainWindowTests
         Line(R.ck_LoginMsg_LoginOk)
         Assert.Single(f.Controls.OfType(Of 采集))
         Assert.True(f.开始采集ToolStripButton.Available AndAlso xyt_login AndAlso f.登录状态ToolStripStatusLabel.IsLink)
-        Assert.EndsWith(R.LoginState, f.登录状态ToolStripStatusLabel.Text)
+        Assert.Equal("acc" & R.LoginState, f.登录状态ToolStripStatusLabel.Text)
         peer.Close()
         Pump(Function() f.登录状态ToolStripStatusLabel.Text.EndsWith(R.NoLoginStateErr))
         Assert.EndsWith(R.NoLoginStateErr, f.登录状态ToolStripStatusLabel.Text)

@@ -220,8 +220,8 @@ Public Class RulesTests
         Dim a As 采集.Record = parse("<head><i v=' http://i.test/?id=7 '/><y v='http://s.test'/><h v='http://g.test/a.gif_1.jpg?x'/><col>35.00y</col><n title='Hat'>Shop</n></head>")
         Assert.Equal({"http://i.test/?id=7", "http://s.test", "http://s.test", "http://i.test/?id=7", "http://g.test/a.gif", "35", "Hat", "Shop"},
                      {a.宝贝地址, a.网店地址, a.采集, a.原始网店地址, a.详情地址, a.价格, a.原始宝贝名, a.宝贝名称})
-        Dim b As 采集.Record = parse("<html><input id='mainframeurl' value='http://i.test/?id=123&amp;x=1'/><p>ecityid=88</p><div><div class='fixedprice'><div data-clk='http://g.test/b.jpg_2.jpg'/></div></div><em class='tb-rmb-num'>3y.5</em><a class='shop-name' title='Cap'><b>Store</b></a></html>")
-        Assert.Equal({"123", "88", "88", "http://g.test/b.jpg", "3", "Cap", "Store"}, {b.宝贝地址, b.网店地址, b.采集, b.详情地址, b.价格, b.原始宝贝名, b.宝贝名称})
+        Dim b As 采集.Record = parse("<html><input id='mainframeurl' value='http://i.test/?id=123&amp;x=1'/><p>ecityid=88</p><div><div class='fixedprice'><div data-clk='http://g.test/b.png?2'/></div></div><em class='tb-rmb-num'>3y.5</em><a class='shop-name' title='Cap'><b>Store</b></a></html>")
+        Assert.Equal({"123", "88", "88", "http://g.test/b.png", "3", "Cap", "Store"}, {b.宝贝地址, b.网店地址, b.采集, b.详情地址, b.价格, b.原始宝贝名, b.宝贝名称})
         Assert.Equal("35.00", parse("<head><i v='u'/><col>35.00</col></head>").价格)
         Assert.Null(parse("<head><i v='u'/><col>12y</col></head>"))
         Assert.Null(parse("<head><i v=' '/><col>1</col></head>"))
