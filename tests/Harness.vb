@@ -84,7 +84,8 @@ Public Module Stub
 
     Sub New()
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralrilio.exe")
-        Dim t As New Thread(Sub() StubServer.StubServer.Main(New String() {exe, CStr(LoginPort), CStr(HttpPort)})) With {.IsBackground = True}
+        Dim args As String() = {exe, CStr(LoginPort), CStr(HttpPort)}
+        Dim t As New Thread(Sub() StubServer.StubServer.Main(args)) With {.IsBackground = True}
         t.Start()
         Pump(Function()
                  Try
