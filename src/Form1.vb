@@ -79,7 +79,12 @@ Public Class Form1
             记住密码CheckBox.Checked = True
 
             旺旺帐号TextBox.Text = an_loginstr(0)
-            密码TextBox.Text = an_loginstr(1)
+            ' The password is kept protected for this user; a setting saved in plain text is read as it is.
+            Try
+                密码TextBox.Text = System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(an_loginstr(1)), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+            Catch ex As Exception
+                密码TextBox.Text = an_loginstr(1)
+            End Try
 
         End If
         CUV = Me
@@ -238,7 +243,7 @@ Public Class Form1
                         Exit Sub
                     End If
                     If 记住密码CheckBox.Checked Then
-                        My.Settings.AutoLogin = 旺旺帐号TextBox.Text & vbTab & 密码TextBox.Text
+                        My.Settings.AutoLogin = 旺旺帐号TextBox.Text & vbTab & Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(密码TextBox.Text), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
                     End If
 
                     StartWork()
@@ -681,7 +686,7 @@ Public Class Form1
             AddHandler CUV.ResetPasswordErr, AddressOf s.ResetErr
             s.Show()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 

@@ -357,7 +357,13 @@ Public Class MainWindowTests
         f.GetType().GetProperty("AutoLoginTime", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, auto)
         Serve()
         xyt_sf = "acc" & vbTab & "pw"
+        f.记住密码CheckBox.Checked = True
+        f.旺旺帐号TextBox.Text = "acc"
+        f.密码TextBox.Text = "p-w"
         Line(R.ck_LoginMsg_LoginOk)
+        ' the remembered password is not kept in plain text
+        Assert.StartsWith("acc" & vbTab, S.Settings.AutoLogin)
+        Assert.DoesNotContain("p-w", S.Settings.AutoLogin)
         Assert.Single(f.Controls.OfType(Of 采集))
         Assert.True(f.开始采集ToolStripButton.Available AndAlso xyt_login AndAlso f.登录状态ToolStripStatusLabel.IsLink)
         Assert.Equal("acc" & R.LoginState, f.登录状态ToolStripStatusLabel.Text)
