@@ -274,10 +274,9 @@ Partial Public NotInheritable Class 采集
                     If prop.ChildNodes.Count > 0 Then
                         If Not prop.ChildNodes(0).Attributes("img") Is Nothing Then
                             Dim imgUrl As String = prop.ChildNodes(0).Attributes("img").Value
-                            ' Keeps only the trailing size part. For example, "x_60x60.jpg"
-                            ' becomes "60x60.jpg", and the result is empty when the URL does
-                            ' not end this way.
-                            imgUrl = Regex.Match(imgUrl, "_(\d{2,3}x\d{2,3}\.jpg)$").Groups(1).Value
+                            ' Drops the trailing size part. For example, "x.jpg_60x60.jpg"
+                            ' becomes "x.jpg"; a URL that does not end this way is kept.
+                            imgUrl = Regex.Replace(imgUrl, "_\d{2,3}x\d{2,3}\.jpg$", String.Empty)
                             imgUrl = imgUrl.Substring(0, imgUrl.IndexOf(Path.GetExtension(imgUrl)) + Path.GetExtension(imgUrl).Length)
                             Dim hash As String = BitConverter.ToString(hasher.ComputeHash(Encoding.UTF8.GetBytes(imgUrl))).Replace("-", String.Empty).ToLower
                             If Not propImages.ContainsKey(hash) Then propImages.Add(hash, imgUrl)
@@ -302,7 +301,7 @@ Partial Public NotInheritable Class 采集
                     If prop.ChildNodes.Count > 0 Then
                         If Not prop.ChildNodes(0).Attributes("img") Is Nothing Then
                             Dim imgUrl As String = prop.ChildNodes(0).Attributes("img").Value
-                            imgUrl = Regex.Match(imgUrl, "_(\d{2,3}x\d{2,3}\.jpg)$").Groups(1).Value
+                            imgUrl = Regex.Replace(imgUrl, "_\d{2,3}x\d{2,3}\.jpg$", String.Empty)
                             imgUrl = imgUrl.Substring(0, imgUrl.IndexOf(Path.GetExtension(imgUrl)) + Path.GetExtension(imgUrl).Length)
                             Dim hash As String = BitConverter.ToString(hasher.ComputeHash(Encoding.UTF8.GetBytes(imgUrl))).Replace("-", String.Empty).ToLower
                             If Not linkedImages.ContainsKey(hash) Then linkedImages.Add(hash, imgUrl)

@@ -23,7 +23,7 @@ Partial Public NotInheritable Class 采集
             所在地TextBox.Text = String.Empty
         End If
 
-        If Not IsDBNull(r.Cells(采集list.str.作废原因)) Then
+        If Not IsDBNull(r.Cells(采集list.str.作废原因).Value) Then
             Dim 作废Html As String = r.Cells(采集list.str.作废原因).Value
             宝贝描述WebBrowser.DocumentText = 作废Html
             宝贝描述源代码TextBox.Text = 作废Html
@@ -34,7 +34,7 @@ Partial Public NotInheritable Class 采集
 
         ' Tiles from the previous row are disposed, and the panel emptied, before this row's tiles
         ' are built.
-        For Each ctl As Control In FlowLayoutPanel1.Controls
+        For Each ctl As Control In New ArrayList(FlowLayoutPanel1.Controls)
             ctl.Dispose()
         Next
         FlowLayoutPanel1.Controls.Clear()
@@ -68,11 +68,11 @@ Partial Public NotInheritable Class 采集
                     End If
                     Dim im As Image = Nothing
                     Try
-                        ' The stream is left open because an Image read from a stream needs that
-                        ' stream for its whole lifetime. When no file was found, the empty path
-                        ' makes FileStream throw, which leaves im Nothing and the placeholder in
+                        ' The file is read into memory, because an Image read from a stream needs
+                        ' that stream for its whole lifetime. When no file was found, the empty path
+                        ' makes ReadAllBytes throw, which leaves im Nothing and the placeholder in
                         ' use.
-                        im = Image.FromStream(New FileStream(图片路径实际, FileMode.Open, FileAccess.Read, FileShare.Read), False, False)
+                        im = Image.FromStream(New MemoryStream(File.ReadAllBytes(图片路径实际)), False, False)
                     Catch ex As Exception
                         图片路径实际 = String.Empty
                         im = Nothing
@@ -212,8 +212,8 @@ Partial Public NotInheritable Class 采集
     '获取【老】采集列表内容
     '------------------------------------------------------------------------------------
     Public Function GetHPageInfo_U(ByVal pagePath As String, ByVal codePage As String) As Record '最新版解析
-        ' Any exception while parsing, such as a missing attribute or a cut index of -1, is
-        ' swallowed here, and the caller only sees Nothing.
+        ' Any exception while parsing, such as a missing attribute, is swallowed here, and the
+        ' caller only sees Nothing.
         Try
             Dim r_doc As XmlDocument = 获取网页Xml(pagePath, System.Text.Encoding.Default, Nothing, Nothing)
             If Not r_doc Is Nothing Then
@@ -227,7 +227,7 @@ Partial Public NotInheritable Class 采集
                         node = r_doc.SelectSingleNode("head/i")
                         If Not node Is Nothing Then .宝贝地址 = node.Attributes("v").Value.Trim
                         ' Without an item address the record is rejected.
-                        If .宝贝地址.Length = 0 Then System.Diagnostics.Debugger.Break() : Return Nothing
+                        If .宝贝地址.Length = 0 Then Return Nothing
                         node = r_doc.SelectSingleNode("head/y")
                         If Not node Is Nothing Then .网店地址 = node.Attributes("v").Value.Trim
                         .添加时间 = Now.ToShortDateString
@@ -243,7 +243,7 @@ Partial Public NotInheritable Class 采集
                             If .详情地址.IndexOf(".png") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".png") < as网址) Then
                                 as网址 = .详情地址.IndexOf(".png")
                             End If
-                            .详情地址 = .详情地址.Substring(0, as网址 + 4)
+                            If as网址 >= 0 Then .详情地址 = .详情地址.Substring(0, as网址 + 4)
                         End If
 
                         '无条件的取：
@@ -256,12 +256,13 @@ Partial Public NotInheritable Class 采集
                                 .价格 = s
                             Else
                                 ' A non-numeric price falls back to the text before the first ".",
-                                ' then to the text before the first "y": "35.00y" gives "35".
-                                s = s.Substring(0, s.IndexOf("."))
+                                ' then to the text before the first "y" (the whole text where there is
+                                ' none): "35.00y" gives "35", "12y" gives "12".
+                                s = s.Split("."c)(0)
                                 If IsNumeric(s) Then
                                     .价格 = s
                                 Else
-                                    s = s.Substring(0, s.IndexOf("y"))
+                                    s = s.Split("y"c)(0)
                                     If IsNumeric(s) Then
                                         .价格 = s
                                     End If
@@ -284,7 +285,7 @@ Partial Public NotInheritable Class 采集
                         node = r_doc.SelectSingleNode("*/input[@id='mainframeurl']")
                         ' Only the digits after "?id=" are kept: "?id=123&x=1" gives "123".
                         If Not node Is Nothing Then .宝贝地址 = Regex.Match(node.Attributes("value").Value, "\?id\=(\d+)").Groups(1).Value.Trim
-                        If .宝贝地址.Length = 0 Then System.Diagnostics.Debugger.Break() : Return Nothing
+                        If .宝贝地址.Length = 0 Then Return Nothing
                         ' When there is no ecityid match, the shop address is left empty and
                         ' parsing goes on.
                         .网店地址 = Regex.Match(r_doc.InnerXml, "ecityid\=(\d+)").Groups(1).Value.Trim
@@ -301,7 +302,7 @@ Partial Public NotInheritable Class 采集
                             If .详情地址.IndexOf(".png") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".png") < as网址) Then
                                 as网址 = .详情地址.IndexOf(".png")
                             End If
-                            .详情地址 = .详情地址.Substring(0, as网址 + 4)
+                            If as网址 >= 0 Then .详情地址 = .详情地址.Substring(0, as网址 + 4)
                         End If
 
                         '无条件的取：
@@ -313,11 +314,11 @@ Partial Public NotInheritable Class 采集
                             If IsNumeric(s) Then
                                 .价格 = s
                             Else
-                                s = s.Substring(0, s.IndexOf("."))
+                                s = s.Split("."c)(0)
                                 If IsNumeric(s) Then
                                     .价格 = s
                                 Else
-                                    s = s.Substring(0, s.IndexOf("y"))
+                                    s = s.Split("y"c)(0)
                                     If IsNumeric(s) Then
                                         .价格 = s
                                     End If
@@ -360,7 +361,7 @@ Partial Public NotInheritable Class 采集
                                 "发布时间", "邮费", "单品邮费", "原始网店地址", _
                                 "增加重量", "增加体积", "体积单位", "原始宝贝名", "有效期", _
                                 "综合排名", "定义信息", "最后采集时间", _
-                               "采集时间", "价格", "上下架时间", "销量", "信用", "图片数量", "履行详细信息", "广告语"}
+                               "采集时间", "上下架时间", "销量", "信用", "图片数量", "履行详细信息", "广告语"}
 
         For i As Integer = 0 To UBound(flds)
             t.Columns.Add(flds(i))

@@ -204,7 +204,7 @@ Partial Public Class 采集
     Private Sub 前台地址管理(ByVal sender As Object, ByVal e As System.EventArgs) Handles 添加店铺Button.Click
         If Me.店铺地址TextBox.Text.Trim.Length > 0 Then
             Dim 网址 As String = Me.店铺地址TextBox.Text.Trim
-            Dim 添加http As Integer = If((网址.Length < 7) OrElse (Not 网址.Substring(0, 7) = "http://"), 1, 0)
+            Dim 添加http As Integer = If((网址.Length < 7) OrElse (Not 网址.Substring(0, 7) = "http://" AndAlso Not 网址.StartsWith("https://")), 1, 0)
             If 添加http Then 网址 = "http://" + 网址
             Try
                 Dim u As New Uri(网址)
@@ -235,7 +235,7 @@ Partial Public Class 采集
                 If s(I).Trim.Length = 0 Then Continue For
                 Try
                     Dim u As String = s(I).Trim()
-                    Dim 添加http As Integer = If((u.Length < 7) OrElse (Not u.Substring(0, 7) = "http://"), 1, 0)
+                    Dim 添加http As Integer = If((u.Length < 7) OrElse (Not u.Substring(0, 7) = "http://" AndAlso Not u.StartsWith("https://")), 1, 0)
                     If 添加http Then u = "http://" + u
 
                     Dim uri1 As New Uri(u)
@@ -264,7 +264,7 @@ Partial Public Class 采集
                         If s(I).Trim.Length = 0 Then Continue For
                         Try
                             Dim u As String = s(I).Trim()
-                            Dim 添加http As Integer = If((u.Length < 7) OrElse (Not u.Substring(0, 7) = "http://"), 1, 0)
+                            Dim 添加http As Integer = If((u.Length < 7) OrElse (Not u.Substring(0, 7) = "http://" AndAlso Not u.StartsWith("https://")), 1, 0)
                             If 添加http Then u = "http://" + u
 
                             Dim uri1 As New Uri(u)
@@ -420,7 +420,7 @@ Partial Public Class 采集
     Private Sub AddUrlFromLater(ByVal sender As Object, ByVal e As EventArgs) Handles 添加单品Button.Click
         If 单品地址TextBox.Text.Trim.Length > 0 Then
             Dim 网址 As String = 单品地址TextBox.Text.Trim
-            Dim 添加http As Integer = If((网址.Length < 7) OrElse (Not 网址.Substring(0, 7) = "http://"), 1, 0)
+            Dim 添加http As Integer = If((网址.Length < 7) OrElse (Not 网址.Substring(0, 7) = "http://" AndAlso Not 网址.StartsWith("https://")), 1, 0)
             If 添加http Then 网址 = "http://" + 网址
             Try
                 Dim u As New Uri(网址)

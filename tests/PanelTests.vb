@@ -66,6 +66,9 @@ Public Class PanelTests
         Next
         Assert.Equal({"http://shop.test"}, Texts(p.店铺列表TreeView))
         Assert.Equal(String.Empty, p.店铺地址TextBox.Text)
+        p.店铺地址TextBox.Text = "https://shop.test/list.htm"
+        p.添加店铺Button.PerformClick()
+        Assert.Equal({"http://shop.test", "https://shop.test"}, Texts(p.店铺列表TreeView))
     End Sub
 
     ' Job 17: Add an item address
@@ -77,6 +80,9 @@ Public Class PanelTests
         p.添加单品Button.PerformClick()
         Assert.Equal({"http://item.test/item.htm?id=7"}, Texts(p.单品列表TreeView))
         Assert.Equal(String.Empty, p.单品地址TextBox.Text)
+        p.单品地址TextBox.Text = "https://item.test/item.htm?id=8"
+        p.添加单品Button.PerformClick()
+        Assert.Equal("https://item.test/item.htm?id=8", Texts(p.单品列表TreeView).Last())
     End Sub
 
     ' Job 18: Drag and drop
@@ -85,9 +91,9 @@ Public Class PanelTests
         Dim p As 采集 = NewPanel(NewMain())
         Dim txt As String = Path.Combine(Path.GetTempPath(), "panel-drop.txt")
         File.WriteAllText(txt, "item.test/item.htm?id=1" & vbCrLf & vbCrLf & "http://item.test/item.htm?id=2", Encoding.Unicode)
-        Raise(p.店铺列表TreeView, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.Text, "a.test/x.htm" & vbCr & "b.test" & vbCr & "a.test"), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Raise(p.店铺列表TreeView, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.Text, "a.test/x.htm" & vbCr & "b.test" & vbCr & "a.test" & vbCr & "https://c.test/y"), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
         Raise(p.单品列表TreeView, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {txt}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
-        Assert.Equal({"http://a.test", "http://b.test"}, Texts(p.店铺列表TreeView))
+        Assert.Equal({"http://a.test", "http://b.test", "https://c.test"}, Texts(p.店铺列表TreeView))
         Assert.Equal({"http://item.test/item.htm?id=1", "http://item.test/item.htm?id=2"}, Texts(p.单品列表TreeView))
     End Sub
 
@@ -186,7 +192,7 @@ Public Class PanelTests
             pages.Content("http://item.test/d.js") = "coverCallback(<b>Red hat</b>');"
             Dim t As DataTable = Collect(f, p, Serve(pages, "101", "Hat", "12.50", "imgs:'http://item.test/d.js'"))
             ' nothing in a run sets the picture columns: a slot entry (no file: placeholder) and a tile entry
-            t.Rows(0)("图片路径") = "a:详描;b:色:x:红色"
+            t.Rows(0)("图片路径") = "a:详描;b:色:x:红色;c:色:x:蓝色"
             t.Rows(0)("图片描述") = "红色|大红"
             Dim g As DataGridView = p.数据表DataGridView
             g.ClearSelection()
@@ -197,6 +203,15 @@ Public Class PanelTests
             Assert.Equal({"红色", "大红"}, {p.属性DataGridView.Rows(0).Cells(0).Value, p.属性DataGridView.Rows(0).Cells(1).Value})
             Raise(p.Pic2, "OnMouseEnter", EventArgs.Empty)
             Assert.Null(p.PicB.Image)
+            ' another selection disposes every old tile; an empty (null) description clears the source box
+            Dim tiles As Control() = p.FlowLayoutPanel1.Controls.Cast(Of Control).ToArray()
+            Assert.Equal(2, tiles.Length)
+            t.Rows(0)("描述内容") = DBNull.Value
+            g.ClearSelection()
+            g.Rows(0).Selected = True
+            Assert.True(tiles.All(Function(c) c.IsDisposed))
+            Assert.Equal(2, p.FlowLayoutPanel1.Controls.Count)
+            Assert.Equal(String.Empty, p.宝贝描述源代码TextBox.Text)
         End Using
     End Sub
 
@@ -207,13 +222,18 @@ Public Class PanelTests
             Dim f As Form1 = NewMain()
             Dim p As 采集 = NewPanel(f)
             Dim img As String = "http://img.test/p" & DateTime.Now.Ticks & ".jpg"
+            Dim img2 As String = img.Replace("/p", "/q")
             pages.Content(img) = "jpeg"
-            Dim t As DataTable = Collect(f, p, Serve(pages, "5", "A", "1", "prop:[{'@valueUrl':'" & img & "_60x60.jpg'}]"))
+            pages.Content(img2) = "jpg2"
+            ' a sale property's picture (img, at its 60x60 size) is fetched at its full size
+            Dim t As DataTable = Collect(f, p, Serve(pages, "5", "A", "1", "prop:[{'@valueUrl':'" & img & "_60x60.jpg'},{'@pid':'8','@title':'红','v':{'@img':'" & img2 & "_60x60.jpg'}}]"))
             Dim file1 As String = Application.StartupPath & "\imgs\items\" & Md5Name(img) & ".jpg"
-            Pump(Function() File.Exists(file1) AndAlso New FileInfo(file1).Length = 4)
-            Assert.Equal("jpeg", File.ReadAllText(file1))
+            Dim file2 As String = Application.StartupPath & "\imgs\items\" & Md5Name(img2) & ".jpg"
+            Pump(Function() File.Exists(file1) AndAlso New FileInfo(file1).Length = 4 AndAlso File.Exists(file2) AndAlso New FileInfo(file2).Length = 4)
+            Assert.Equal({"jpeg", "jpg2"}, {File.ReadAllText(file1), File.ReadAllText(file2)})
             File.Delete(file1)
-            Assert.Equal(Md5Name(img) & "_0.jpg|", t.Rows(0)("主图说明"))
+            File.Delete(file2)
+            Assert.Equal(Md5Name(img) & "_0.jpg|" & Md5Name(img2) & "_8.jpg|", t.Rows(0)("主图说明"))
         End Using
     End Sub
 

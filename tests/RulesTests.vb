@@ -223,7 +223,11 @@ Public Class RulesTests
         Dim b As 采集.Record = parse("<html><input id='mainframeurl' value='http://i.test/?id=123&amp;x=1'/><p>ecityid=88</p><div><div class='fixedprice'><div data-clk='http://g.test/b.png?2'/></div></div><em class='tb-rmb-num'>3y.5</em><a class='shop-name' title='Cap'><b>Store</b></a></html>")
         Assert.Equal({"123", "88", "88", "http://g.test/b.png", "3", "Cap", "Store"}, {b.宝贝地址, b.网店地址, b.采集, b.详情地址, b.价格, b.原始宝贝名, b.宝贝名称})
         Assert.Equal("35.00", parse("<head><i v='u'/><col>35.00</col></head>").价格)
-        Assert.Null(parse("<head><i v='u'/><col>12y</col></head>"))
+        ' no dot in the price; a detail address with a .png and no .jpg, or with no picture
+        Dim c As 采集.Record = parse("<head><i v='u'/><h v='http://g.test/c.png'/><col>12y</col></head>")
+        Assert.Equal({"12", "http://g.test/c.png"}, {c.价格, c.详情地址})
+        Dim d As 采集.Record = parse("<html><input id='mainframeurl' value='?id=5'/><div><div class='fixedprice'><div data-clk='http://g.test/d?2'/></div></div><em class='tb-rmb-num'>7y</em></html>")
+        Assert.Equal({"7", "http://g.test/d?2"}, {d.价格, d.详情地址})
         Assert.Null(parse("<head><i v=' '/><col>1</col></head>"))
         Assert.Null(parse("<html><input id='mainframeurl' value='http://i.test/?x=1'/></html>"))
         Directory.Delete(dir, True)
