@@ -102,6 +102,8 @@ Partial Public NotInheritable Class 采集
             ' This runs when the data is null or empty.
             MessageBox.Show("标记数加载失败，请检查是否登录淘宝或者网络！", "失败", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
+        ' A placeholder left by a failed fetch may start another one.
+        If 父节点.Nodes.ContainsKey("loading") Then 父节点.Nodes("loading").Tag = Nothing
 
         加载类目Label.Visible = False
         设置状态("", False, -1, -1)
@@ -124,11 +126,13 @@ Partial Public NotInheritable Class 采集
     Private Sub TV_标记_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles 类目列表TreeView.BeforeExpand
 
         ' Only nodes still holding the placeholder start a fetch, so expanding an already loaded
-        ' node costs nothing.
-        If e.Node.Nodes.ContainsKey("loading") Then
+        ' node costs nothing. The placeholder's Tag marks a fetch under way, so expanding again
+        ' before it ends starts no second one.
+        If e.Node.Nodes.ContainsKey("loading") AndAlso e.Node.Nodes("loading").Tag Is Nothing Then
             加载类目Label.Visible = True
             设置状态("*", True, -1, -1)
             Dim __thread As New Thread(AddressOf 加载标记)
+            e.Node.Nodes("loading").Tag = __thread
             __thread.Start(e.Node)
         End If
 
