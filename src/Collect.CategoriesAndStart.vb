@@ -6,19 +6,6 @@ Imports System.Xml
 Partial Public NotInheritable Class 采集
     Inherits UserControl
 
-    Friend WithEvents TV_列表1 As TreeView
-    Friend WithEvents Button1 As Button
-    Friend WithEvents TextBox1 As TextBox
-    Friend WithEvents CheckBox入库 As CheckBox
-    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
-    Friend WithEvents TV_列表2 As TreeView
-    Friend WithEvents Button2 As Button
-    Friend WithEvents TextBox2 As TextBox
-    Friend WithEvents ToolStripMenuItem3 As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem4 As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
-
     Public Event 采集完毕 As NoArgsCallback
 
     Private Sub 加载标记ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 加载类目Button.Click

@@ -7,12 +7,10 @@ Imports Ahx
 Partial Public NotInheritable Class 采集
     Inherits UserControl
 
-    Private px As Int32 '任务完成数量
     Private 停止采集 As Boolean '是否要求停止采集
 
     Private qa As NoArgsCallback
 
-    Public qb As List(Of TreeNode)
     Private 采集中 As Boolean
 
     Private Sub 采集节点(ByVal categoryNode As TreeNode, ByVal table As DataTable, ByVal client As HttpHelper, ByVal hasher As MD5CryptoServiceProvider)
