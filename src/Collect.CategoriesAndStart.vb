@@ -8,7 +8,7 @@ Partial Public NotInheritable Class 采集
 
     Public Event 采集完毕 As NoArgsCallback
 
-    Private Sub 加载标记ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 加载类目Button.Click
+    Private Sub 加载类目Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 加载类目Button.Click
         加载类目Label.Visible = True
         加载类目Button.Enabled = False
         设置状态("*", True, -1, -1)
@@ -37,7 +37,7 @@ Partial Public NotInheritable Class 采集
             For Each __node In 数据
                 __tn = 类目列表TreeView.Nodes.Add(__node.InnerText)
                 __tn.Tag = "标记选择:" & __node.Attributes("value").Value
-                ' The "loading" placeholder child makes the node expandable. TV_标记_BeforeExpand
+                ' The "loading" placeholder child makes the node expandable. 类目列表TreeView_BeforeExpand
                 ' treats it as the signal that the children have not been fetched yet.
                 __tn.Nodes.Add("*").Name = "loading"
             Next
@@ -110,7 +110,7 @@ Partial Public NotInheritable Class 采集
 
         Me.Invoke(__d, __obj)
     End Sub
-    Private Sub TV_标记_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles 类目列表TreeView.BeforeExpand
+    Private Sub 类目列表TreeView_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles 类目列表TreeView.BeforeExpand
 
         ' Only nodes still holding the placeholder start a fetch, so expanding an already loaded
         ' node costs nothing. The placeholder's Tag marks a fetch under way, so expanding again

@@ -9,24 +9,24 @@ Partial Public NotInheritable Class 采集
     ''' Fills the detail panel from the first selected row; with no selection the panel keeps the
     ''' previous row's values.
     ''' </summary>
-    Private Sub dgvCj可采集_DataView_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles 数据表DataGridView.SelectionChanged
+    Private Sub 数据表DataGridView_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles 数据表DataGridView.SelectionChanged
         If 数据表DataGridView.SelectedRows.Count = 0 Then Return
         Dim r As DataGridViewRow = 数据表DataGridView.SelectedRows(0)
 
         宝贝标题TextBox.Text = r.Cells(采集list.str.标题).Value
-        一口价TextBox.Text = r.Cells(采集list.str.皮肤).Value
+        一口价TextBox.Text = r.Cells(采集list.str.一口价).Value
 
-        If Not IsDBNull(r.Cells(采集list.str.宝贝地址)) AndAlso Not IsDBNull(r.Cells(采集list.str.网店地址)) Then
+        If Not IsDBNull(r.Cells(采集list.str.宝贝ID)) AndAlso Not IsDBNull(r.Cells(采集list.str.网店地址)) Then
             ' " :=: " joins the two addresses only when a shop address exists.
-            所在地TextBox.Text = r.Cells(采集list.str.宝贝地址).Value & IIf(r.Cells(采集list.str.网店地址).Value.ToString.Length > 0, " :=: ", String.Empty) & r.Cells(采集list.str.网店地址).Value
+            所在地TextBox.Text = r.Cells(采集list.str.宝贝ID).Value & IIf(r.Cells(采集list.str.网店地址).Value.ToString.Length > 0, " :=: ", String.Empty) & r.Cells(采集list.str.网店地址).Value
         Else
             所在地TextBox.Text = String.Empty
         End If
 
-        If Not IsDBNull(r.Cells(采集list.str.作废原因).Value) Then
-            Dim 作废Html As String = r.Cells(采集list.str.作废原因).Value
-            宝贝描述WebBrowser.DocumentText = 作废Html
-            宝贝描述源代码TextBox.Text = 作废Html
+        If Not IsDBNull(r.Cells(采集list.str.描述内容).Value) Then
+            Dim 描述Html As String = r.Cells(采集list.str.描述内容).Value
+            宝贝描述WebBrowser.DocumentText = 描述Html
+            宝贝描述源代码TextBox.Text = 描述Html
         Else
             宝贝描述WebBrowser.DocumentText = String.Empty
             宝贝描述源代码TextBox.Text = String.Empty
@@ -79,12 +79,11 @@ Partial Public NotInheritable Class 采集
                     End Try
 
                     If l_图片行(1) = "详描" Then
-                        Dim ndx As Double = i + 1
                         ' Choose is 1-based and returns Nothing outside 1 to 5, so the slot
                         ' follows the entry's position in the whole list, not the count of 详描
-                        ' entries. The third entry goes to _2, and entries from the sixth on are
+                        ' entries. The third entry goes to Pic3, and entries from the sixth on are
                         ' not shown.
-                        Dim pb_t As PictureBox = Choose(ndx, Pic1, Pic2, Pic3, Pic4, Pic5)
+                        Dim pb_t As PictureBox = Choose(i + 1, Pic1, Pic2, Pic3, Pic4, Pic5)
                         If Not pb_t Is Nothing Then
                             If 图片路径实际.Length > 0 AndAlso Not im Is Nothing Then
                                 pb_t.SizeMode = PictureBoxSizeMode.Zoom
@@ -183,7 +182,7 @@ Partial Public NotInheritable Class 采集
     ''' Hovering a slot shows its image in the large preview and frames the slot; the placeholder is
     ''' shown instead when the slot holds no real image.
     ''' </summary>
-    Private Sub pbCj可采集_暂存图片_items_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles Pic1.MouseEnter, Pic2.MouseEnter, Pic3.MouseEnter, Pic4.MouseEnter, Pic5.MouseEnter
+    Private Sub Pic_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles Pic1.MouseEnter, Pic2.MouseEnter, Pic3.MouseEnter, Pic4.MouseEnter, Pic5.MouseEnter
         Dim pb As PictureBox = sender
         If Not pb.Image Is Nothing Then
             If pb.Tag Is Nothing Then
@@ -236,14 +235,14 @@ Partial Public NotInheritable Class 采集
                         node = r_doc.SelectSingleNode("head/h")
                         If Not node Is Nothing Then
                             .详情地址 = node.Attributes("v").Value.Trim
-                            Dim as网址 As Integer = .详情地址.IndexOf(".jpg")
-                            If .详情地址.IndexOf(".gif") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".gif") < as网址) Then
-                                as网址 = .详情地址.IndexOf(".gif")
+                            Dim 扩展名位置 As Integer = .详情地址.IndexOf(".jpg")
+                            If .详情地址.IndexOf(".gif") > 0 AndAlso (扩展名位置 < 0 OrElse .详情地址.IndexOf(".gif") < 扩展名位置) Then
+                                扩展名位置 = .详情地址.IndexOf(".gif")
                             End If
-                            If .详情地址.IndexOf(".png") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".png") < as网址) Then
-                                as网址 = .详情地址.IndexOf(".png")
+                            If .详情地址.IndexOf(".png") > 0 AndAlso (扩展名位置 < 0 OrElse .详情地址.IndexOf(".png") < 扩展名位置) Then
+                                扩展名位置 = .详情地址.IndexOf(".png")
                             End If
-                            If as网址 >= 0 Then .详情地址 = .详情地址.Substring(0, as网址 + 4)
+                            If 扩展名位置 >= 0 Then .详情地址 = .详情地址.Substring(0, 扩展名位置 + 4)
                         End If
 
                         '无条件的取：
@@ -295,14 +294,14 @@ Partial Public NotInheritable Class 采集
                         node = r_doc.SelectSingleNode("*/div/div[@class='fixedprice']/div")
                         If Not node Is Nothing Then
                             .详情地址 = node.Attributes("data-clk").Value.Trim
-                            Dim as网址 As Integer = .详情地址.IndexOf(".jpg")
-                            If .详情地址.IndexOf(".gif") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".gif") < as网址) Then
-                                as网址 = .详情地址.IndexOf(".gif")
+                            Dim 扩展名位置 As Integer = .详情地址.IndexOf(".jpg")
+                            If .详情地址.IndexOf(".gif") > 0 AndAlso (扩展名位置 < 0 OrElse .详情地址.IndexOf(".gif") < 扩展名位置) Then
+                                扩展名位置 = .详情地址.IndexOf(".gif")
                             End If
-                            If .详情地址.IndexOf(".png") > 0 AndAlso (as网址 < 0 OrElse .详情地址.IndexOf(".png") < as网址) Then
-                                as网址 = .详情地址.IndexOf(".png")
+                            If .详情地址.IndexOf(".png") > 0 AndAlso (扩展名位置 < 0 OrElse .详情地址.IndexOf(".png") < 扩展名位置) Then
+                                扩展名位置 = .详情地址.IndexOf(".png")
                             End If
-                            If as网址 >= 0 Then .详情地址 = .详情地址.Substring(0, as网址 + 4)
+                            If 扩展名位置 >= 0 Then .详情地址 = .详情地址.Substring(0, 扩展名位置 + 4)
                         End If
 
                         '无条件的取：
@@ -381,10 +380,10 @@ Partial Public NotInheritable Class 采集
         Public NotInheritable Class str
             Public Const 选定 As String = "选择"
             Public Const 标题 As String = "宝贝标题"
-            Public Const 皮肤 As String = "一口价"
-            Public Const 宝贝地址 As String = "宝贝ID"
+            Public Const 一口价 As String = "一口价"
+            Public Const 宝贝ID As String = "宝贝ID"
             Public Const 网店地址 As String = "卖家店铺"
-            Public Const 作废原因 As String = "描述内容"
+            Public Const 描述内容 As String = "描述内容"
             Public Const 图片路径 As String = "图片路径"
             Public Const 图片描述 As String = "图片描述"
         End Class

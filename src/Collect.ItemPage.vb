@@ -437,13 +437,13 @@ Partial Public NotInheritable Class 采集
         CType(sender, WebClient).Dispose()
     End Sub
 
-    Private Sub numCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles 采集数量NumericUpDown.ValueChanged
+    Private Sub 采集数量NumericUpDown_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles 采集数量NumericUpDown.ValueChanged
         ' The progress bar maximum follows this count.
         maxCount = Convert.ToInt32(采集数量NumericUpDown.Value)
         CUV.Progress.Maximum = maxCount
     End Sub
 
-    Private Sub dgvItems_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles 数据表DataGridView.CellClick
+    Private Sub 数据表DataGridView_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles 数据表DataGridView.CellClick
         If 数据表DataGridView.Rows.Count = 0 OrElse 数据表DataGridView.CurrentRow Is Nothing Then
         Else
             ' A click on the column 0 header (row index -1) flips every row's checkbox to the
@@ -464,7 +464,7 @@ Partial Public NotInheritable Class 采集
     End Sub
 
     '标画行号
-    Private Sub dgvItems_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs) Handles 数据表DataGridView.RowPostPaint
+    Private Sub 数据表DataGridView_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs) Handles 数据表DataGridView.RowPostPaint
         ' Draws a 1-based row number 15 px in from the row's left edge, roughly centred
         ' vertically (6 px above the midpoint).
         e.Graphics.DrawString((e.RowIndex + 1).ToString(), If(e.InheritedRowStyle.Font, 数据表DataGridView.Font), New SolidBrush(数据表DataGridView.RowHeadersDefaultCellStyle.ForeColor), CSng(e.RowBounds.Location.X + 15), CSng(e.RowBounds.Location.Y + (e.RowBounds.Height / 2) - 6))

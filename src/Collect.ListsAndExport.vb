@@ -125,7 +125,7 @@ Partial Public Class 采集
         保存文件(Join(所有行.ToArray, vbCrLf) & vbCrLf, 保存文件路径, System.Text.Encoding.Unicode)
     End Sub
     '导出数据
-    Private Sub 添加无名店铺(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub 导出数据(ByVal sender As Object, ByVal e As EventArgs)
         If 数据表DataGridView.DataSource Is Nothing Then
             MessageBox.Show("采集列表为空。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return
@@ -258,7 +258,7 @@ Partial Public Class 采集
             For m As Integer = 0 To UBound(FilePaths)
                 '如果是文本文件，则判断里面的内容
                 If Path.GetExtension(FilePaths(m)).ToLower = ".txt" Then
-                    Dim s As String() = VTF16(FilePaths(m)).Split(vbCr)
+                    Dim s As String() = 读取文本文件(FilePaths(m)).Split(vbCr)
                     For I As Integer = 0 To UBound(s)
                         '空行跳过
                         If s(I).Trim.Length = 0 Then Continue For
@@ -311,8 +311,8 @@ Partial Public Class 采集
                 Dim n As TreeNode = t.SelectedNode
                 转到链接TToolStripMenuItem.Enabled = (n.Parent Is Nothing)
                 重试所有失败链接SToolStripMenuItem.Enabled = (n.Parent Is Nothing)
-                ' On the front list, child nodes with image 3 enable this item, while 43 and 60
-                ' are for root nodes only.
+                ' On the shop list, child nodes with image 3 enable this item, while 转到链接 and
+                ' 重试所有失败链接 are for root nodes only.
                 重试采集此链接CToolStripMenuItem.Enabled = (n.Parent IsNot Nothing) AndAlso (n.ImageIndex = 3)
                 n = Nothing
             Else
@@ -391,7 +391,7 @@ Partial Public Class 采集
         Dim ps As TreeView = ContextMenuStrip1.SourceControl
         前台处理的节点 = New List(Of TreeNode)
         If ps Is 店铺列表TreeView Then
-            ' The front list is searched at every depth, but the later list only at the top level.
+            ' The shop list is searched at every depth, but the item list only at the top level.
             FindFrontTn(ps.Nodes)
         Else
             For Each n As TreeNode In 单品列表TreeView.Nodes

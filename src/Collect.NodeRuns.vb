@@ -9,14 +9,14 @@ Partial Public NotInheritable Class 采集
 
     Private 停止采集 As Boolean '是否要求停止采集
 
-    Private qa As NoArgsCallback
+    Private 采集完毕回调 As NoArgsCallback
 
     Private 采集中 As Boolean
 
     Private Sub 采集节点(ByVal categoryNode As TreeNode, ByVal table As DataTable, ByVal client As HttpHelper, ByVal hasher As MD5CryptoServiceProvider)
         ' Clears this category's child nodes before new ones are added, so a repeated run does not
         ' duplicate entries. The number argument is ignored.
-        Me.qf(categoryNode, 0)
+        Me.清除子节点(categoryNode, 0)
         设置节点状态(categoryNode, 1)
         Dim page As Int32 = 1
         Dim baseUrl As String = categoryNode.Text & n.ev(-562521163)
@@ -37,7 +37,7 @@ Partial Public NotInheritable Class 采集
                             For Each item As XmlNode In items
                                 Dim link As XmlNode = item.SelectSingleNode(n.ev(-562521325))
                                 If Not link Is Nothing Then
-                                    Dim itemNode As TreeNode = Me.qf(categoryNode, link.Attributes(n.ev(-562522843)).Value) '当前分类下采集页的文件夹
+                                    Dim itemNode As TreeNode = Me.添加子节点(categoryNode, link.Attributes(n.ev(-562522843)).Value) '当前分类下采集页的文件夹
                                     设置节点状态(itemNode, 1)
                                     Dim itemRetries As Int32 = Global.ralrilio.My.Settings.ReDoCnt
                                     ' Each entry gets its own retry budget. When it runs out, the
@@ -108,9 +108,9 @@ Partial Public NotInheritable Class 采集
     ''' <summary>
     ''' Called from a worker thread, this blocks on Invoke until the UI thread has added the node.
     ''' </summary>
-    Private Function qf(ByVal parentNode As TreeNode, ByVal text As String) As TreeNode
+    Private Function 添加子节点(ByVal parentNode As TreeNode, ByVal text As String) As TreeNode
         If Me.InvokeRequired Then
-            Return DirectCast(Me.Invoke(New AddNodeCallback(AddressOf Me.qf), New Object() {parentNode, text}), TreeNode)
+            Return DirectCast(Me.Invoke(New AddNodeCallback(AddressOf Me.添加子节点), New Object() {parentNode, text}), TreeNode)
         Else
             Dim node As TreeNode = parentNode.Nodes.Add(text)
             node.EnsureVisible()
@@ -118,9 +118,9 @@ Partial Public NotInheritable Class 采集
         End If
     End Function
 
-    Private Sub qf(ByVal node As TreeNode, ByVal value As Int32)
+    Private Sub 清除子节点(ByVal node As TreeNode, ByVal value As Int32)
         If Me.InvokeRequired Then
-            Me.Invoke(New NodeIndexCallback(AddressOf Me.qf), New Object() {node, value})
+            Me.Invoke(New NodeIndexCallback(AddressOf Me.清除子节点), New Object() {node, value})
         Else
             node.Nodes.Clear()
         End If
@@ -188,8 +188,8 @@ Partial Public NotInheritable Class 采集
         Catch ex As Exception
         End Try
         Me.设置状态(n.ev(-562513774), False, -1, -1)
-        If Not qa Is Nothing Then
-            qa.Invoke()
+        If Not 采集完毕回调 Is Nothing Then
+            采集完毕回调.Invoke()
         End If
     End Sub
 
@@ -241,8 +241,8 @@ Partial Public NotInheritable Class 采集
             Next
         End If
         Me.设置状态(n.ev(-562513774), False, -1, -1)
-        If Not qa Is Nothing Then
-            qa.Invoke()
+        If Not 采集完毕回调 Is Nothing Then
+            采集完毕回调.Invoke()
         End If
     End Sub
 

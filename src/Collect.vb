@@ -47,11 +47,11 @@ Partial Public NotInheritable Class 采集
         可用属性.AddRange(New String() {"品牌", "风格", "颜色", "颜色分类", "尺码", "年份", "[年份]", "季节", "[风格]", "[身份]", "[地域]", "[焦点图]", "冬季", "男装款式", "夏季", "[性别]", "长短袖", "[面料]", "尺寸", "[叶片数]", "鞋底材质", "衣门襟样式", "[男士风格]", "[鞋面材质]", "[夏季]", "[夏季鞋面材料]", "", "", "", "", "", "", "", "", ""})
         ' The same rule as the click above applies: each new instance adds another subscription to
         ' the main form.
-        AddHandler CUV.导出CSVToolStripButton.Click, AddressOf 添加无名店铺
+        AddHandler CUV.导出CSVToolStripButton.Click, AddressOf 导出数据
         ShowCMWeb()
         AddHandler CUV.CMCom, AddressOf UpdateCMPanel
         AddHandler 采集完毕, AddressOf 重置采集按钮
-        qa = AddressOf 重置采集按钮
+        采集完毕回调 = AddressOf 重置采集按钮
         CUV.ToolStripSplitButton1.DropDownItems.AddRange(New ToolStripItem() {ToolStripMenuItem14, ToolStripMenuItem15, ToolStripMenuItem29, BrowserPath})
     End Sub
 End Class

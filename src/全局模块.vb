@@ -65,7 +65,7 @@ Public Module 全局模块
         File.WriteAllText(path, text, encoding)
     End Sub
 
-    Public Function VTF16(ByVal path As String) As String
+    Public Function 读取文本文件(ByVal path As String) As String
         Return File.ReadAllText(path)
     End Function
 
