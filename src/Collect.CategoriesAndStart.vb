@@ -100,15 +100,8 @@ Partial Public NotInheritable Class 采集
         Dim __json As String = GetWebPage(CStr(父节点.Tag), Nothing, Nothing, Nothing, True, False, Nothing)
         Dim __arry As Json对象 = New Json对象(__json)
         Dim __data As ArrayList = __arry.序列化()
-        Dim __d As New ListNodeCallback(AddressOf 加载标记)
-        ' In VB an upper bound of 1 gives two slots. Their order must match the delegate's
-        ' parameters: data, then parent node.
-        Dim __obj(1) As Object
-
-        __obj(0) = __data
-        __obj(1) = 父节点
-
-        Me.Invoke(__d, __obj)
+        ' The arguments' order must match the delegate's parameters: data, then parent node.
+        Me.Invoke(New ListNodeCallback(AddressOf 加载标记), New Object() {__data, 父节点})
     End Sub
     Private Sub 类目列表TreeView_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles 类目列表TreeView.BeforeExpand
 

@@ -71,8 +71,7 @@ Partial Public NotInheritable Class 采集
                     shopUrl = jumpNode.Attributes("url").Value
                 End If
             Else
-                Dim matchedUrl As String = Regex.Match(page, "varShopUrl='(.+)';").Groups(1).Value
-                shopUrl = matchedUrl
+                shopUrl = Regex.Match(page, "varShopUrl='(.+)';").Groups(1).Value
             End If
             .Item("卖家店铺") = shopUrl
             Dim title As String = Regex.Match(page, "title:'(.+)'").Groups(1).Value

@@ -130,9 +130,8 @@ Public Class Form1
         If ExistPanel Then Return
         Dim cUI As 采集 = New 采集(Me)
         cUI.Dock = DockStyle.Fill
-        Dim vUI As 采集 = cUI
-        Me.Controls.Add(vUI)
-        vUI.BringToFront()
+        Me.Controls.Add(cUI)
+        cUI.BringToFront()
 
         开始采集ToolStripButton.Visible = True
         导出CSVToolStripButton.Visible = True
