@@ -125,7 +125,7 @@ Partial Public NotInheritable Class 采集
     End Property
 
     Private Function 登录() As Boolean
-        CUV.SendMessage(Global.ralrilio.My.Resources.ck_CmdReLogin & xyt_sf)
+        主窗体.SendMessage(Global.ralrilio.My.Resources.ck_CmdReLogin & xyt_sf)
         Return xyt_login
     End Function
 
@@ -162,7 +162,7 @@ Partial Public NotInheritable Class 采集
 
         ' The button caption doubles as the run state. "定时开始" means idle; any other caption makes
         ' this click a stop request.
-        If CUV.开始采集ToolStripButton.Text = "定时开始" Then
+        If 主窗体.开始采集ToolStripButton.Text = "定时开始" Then
             停止采集 = False
             类目列表TreeView.Focus()
             ' Each mode needs its own source to be non-empty. The check runs before the grid is
@@ -215,17 +215,17 @@ Partial Public NotInheritable Class 采集
                 Case 2
                     __thread.Start(类目列表TreeView.SelectedNode.Tag)
             End Select
-            CUV.开始采集ToolStripButton.Text = "停止采集"
-            CUV.开始采集ToolStripButton.ToolTipText = "停止采集"
-            CUV.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.采集提示
+            主窗体.开始采集ToolStripButton.Text = "停止采集"
+            主窗体.开始采集ToolStripButton.ToolTipText = "停止采集"
+            主窗体.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.采集提示
         Else
-            CUV.开始采集ToolStripButton.Text = "定时开始"
-            CUV.开始采集ToolStripButton.ToolTipText = "开始采集"
-            CUV.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.播放
+            主窗体.开始采集ToolStripButton.Text = "定时开始"
+            主窗体.开始采集ToolStripButton.ToolTipText = "开始采集"
+            主窗体.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.播放
             ' The button is disabled after a stop request and stays disabled until 重置采集按钮 runs.
             ' This keeps a new run from starting while the worker is still finishing its current
             ' item.
-            CUV.开始采集ToolStripButton.Enabled = False
+            主窗体.开始采集ToolStripButton.Enabled = False
             停止采集 = True
         End If
     End Sub
@@ -236,10 +236,10 @@ Partial Public NotInheritable Class 采集
             Me.Invoke(New MethodInvoker(AddressOf 重置采集按钮))
         Else
             采集中 = False
-            CUV.开始采集ToolStripButton.Text = "定时开始"
-            CUV.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.播放
-            CUV.开始采集ToolStripButton.ToolTipText = String.Empty
-            CUV.开始采集ToolStripButton.Enabled = True
+            主窗体.开始采集ToolStripButton.Text = "定时开始"
+            主窗体.开始采集ToolStripButton.Image = Global.ralrilio.My.Resources.Resources.播放
+            主窗体.开始采集ToolStripButton.ToolTipText = String.Empty
+            主窗体.开始采集ToolStripButton.Enabled = True
         End If
     End Sub
 

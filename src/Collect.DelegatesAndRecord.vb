@@ -40,15 +40,15 @@ Partial Public NotInheritable Class 采集
 
     Private Sub ShowCMWeb()
         ' When HasCM is false, the panel's visibility and contents stay as they were.
-        If CUV.HasCM Then
+        If 主窗体.HasCM Then
             ' The panel is cleared before the browser is added, so repeated calls never stack
             ' several copies of it.
             CMPanel.Controls.Clear()
-            CMPanel.Controls.Add(CUV.CMWeb)
+            CMPanel.Controls.Add(主窗体.CMWeb)
             ' The hosted page sets the panel height through an attribute on its body, and the
             ' attribute name comes from n.ev. If the value is absent or not numeric, CMPanel keeps
             ' its previous height.
-            Dim heightText As String = CUV.CMWeb.Document.Body.GetAttribute(n.ev(-562525410))
+            Dim heightText As String = 主窗体.CMWeb.Document.Body.GetAttribute(n.ev(-562525410))
             If Not heightText Is Nothing Then
                 ' CInt rounds to the nearest integer, so "120.6" gives a height of 121.
                 If IsNumeric(heightText) Then
@@ -65,7 +65,7 @@ Partial Public NotInheritable Class 采集
 
     ''' <summary>
     ''' The argument only decides between hiding and showing. The browser that gets shown always
-    ''' comes from CUV, not from this parameter.
+    ''' comes from 主窗体, not from this parameter.
     ''' </summary>
     Private Sub UpdateCMPanel(ByVal browser As Form1.EWebBrowser)
         If browser Is Nothing Then

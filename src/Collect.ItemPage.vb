@@ -218,8 +218,8 @@ Partial Public NotInheritable Class 采集
                 Next
                 ' After conversion, "+" is escaped as %2B because a form-encoded body would
                 ' otherwise decode it as a space.
-                Dim uploadResult As String = GetWebPage("http://pPic.Taobao.com/UpLoadPic.php", Nothing, Nothing, Nothing, False, True, "type=addProp_2&filetypes=jpg|jpeg|gif|png|JPG|JPEG&fp=" & CUV.Client.ConvertString(Join(colors.ToArray, "|")).Replace("+", "%2B"))
-                uploadResult = CUV.Client.DeConvertString(uploadResult)
+                Dim uploadResult As String = GetWebPage("http://pPic.Taobao.com/UpLoadPic.php", Nothing, Nothing, Nothing, False, True, "type=addProp_2&filetypes=jpg|jpeg|gif|png|JPG|JPEG&fp=" & 主窗体.Client.ConvertString(Join(colors.ToArray, "|")).Replace("+", "%2B"))
+                uploadResult = 主窗体.Client.DeConvertString(uploadResult)
                 .Item("产品图片") = uploadResult
                 .Item("颜色图片") = Join(colors.ToArray, "|")
             End If
@@ -439,7 +439,7 @@ Partial Public NotInheritable Class 采集
     Private Sub 采集数量NumericUpDown_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles 采集数量NumericUpDown.ValueChanged
         ' The progress bar maximum follows this count.
         maxCount = Convert.ToInt32(采集数量NumericUpDown.Value)
-        CUV.Progress.Maximum = maxCount
+        主窗体.Progress.Maximum = maxCount
     End Sub
 
     Private Sub 数据表DataGridView_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles 数据表DataGridView.CellClick

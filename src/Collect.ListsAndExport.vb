@@ -155,18 +155,18 @@ Partial Public Class 采集
         If Me.InvokeRequired Then
             Me.BeginInvoke(New StatusCallback(AddressOf 设置状态), New Object() {filepath, NeedBegin, row, max})
         Else
-            CUV.StateText.Text = filepath
-            CUV.loading.Visible = NeedBegin
+            主窗体.StateText.Text = filepath
+            主窗体.loading.Visible = NeedBegin
             If row >= 0 Then
-                CUV.Progress.Visible = True
+                主窗体.Progress.Visible = True
                 ' Value is set before Maximum, so row must fit the Maximum already in place; a
                 ' negative row hides the bar, and max of 0 or less keeps the old Maximum.
-                CUV.Progress.Value = row
+                主窗体.Progress.Value = row
             Else
-                CUV.Progress.Visible = False
+                主窗体.Progress.Visible = False
             End If
             If max > 0 Then
-                CUV.Progress.Maximum = max
+                主窗体.Progress.Maximum = max
             End If
         End If
     End Sub
@@ -378,9 +378,9 @@ Partial Public Class 采集
             End If
         End If
 
-        CUV.StateText.Text = "正在解析数据"
-        CUV.StateText.ToolTipText = "正在解析数据"
-        CUV.StateText.Image = Global.ralrilio.My.Resources.正在处理
+        主窗体.StateText.Text = "正在解析数据"
+        主窗体.StateText.ToolTipText = "正在解析数据"
+        主窗体.StateText.Image = Global.ralrilio.My.Resources.正在处理
 
         Dim thread1 As New Thread(AddressOf StartCheck1)
         ' The data source is read on the UI thread and handed to the worker as its start argument.
@@ -398,9 +398,9 @@ Partial Public Class 采集
                 If n.ImageIndex = 3 Then 前台处理的节点.Add(n)
             Next
         End If
-        CUV.StateText.Text = "正在解析数据"
-        CUV.StateText.ToolTipText = "正在解析数据"
-        CUV.StateText.Image = Global.ralrilio.My.Resources.正在处理
+        主窗体.StateText.Text = "正在解析数据"
+        主窗体.StateText.ToolTipText = "正在解析数据"
+        主窗体.StateText.Image = Global.ralrilio.My.Resources.正在处理
 
         Dim thread1 As New Thread(AddressOf StartCheck1)
         thread1.Start(Me.数据表DataGridView.DataSource)

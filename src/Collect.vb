@@ -24,7 +24,7 @@ Partial Public NotInheritable Class 采集
     Public 下层节点集合 As List(Of TreeNode)
     Dim 采集同时意味着加入数据表 As Boolean
     ''' <summary>
-    ''' e must not be Nothing, and CUV must already be set, because both are dereferenced here.
+    ''' e must not be Nothing, and 主窗体 must already be set, because both are dereferenced here.
     ''' Every control is created in InitializeComponent, so it has to run before any control is
     ''' touched.
     ''' </summary>
@@ -37,7 +37,7 @@ Partial Public NotInheritable Class 采集
         PicB.Dispose()   '释放内存'发现VB.NET从Vb6时代沿袭下来的关于窗体的隐患实在太多，必须慎重
         ' Handlers added here are never removed in this class. The form's delegate keeps this
         ' control reachable, and a second instance would answer the same click.
-        AddHandler CUV.开始采集ToolStripButton.ButtonClick, AddressOf 开始采集_Click
+        AddHandler 主窗体.开始采集ToolStripButton.ButtonClick, AddressOf 开始采集_Click
         宝贝描述WebBrowser.Parent = TabPage3   '由于这个窗体隐藏且位置偏移，将其移回浏览器
         数据表DataGridView.RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders
         数据表DataGridView.RowHeadersWidth = 50
@@ -47,11 +47,11 @@ Partial Public NotInheritable Class 采集
         可用属性.AddRange(New String() {"品牌", "风格", "颜色", "颜色分类", "尺码", "年份", "[年份]", "季节", "[风格]", "[身份]", "[地域]", "[焦点图]", "冬季", "男装款式", "夏季", "[性别]", "长短袖", "[面料]", "尺寸", "[叶片数]", "鞋底材质", "衣门襟样式", "[男士风格]", "[鞋面材质]", "[夏季]", "[夏季鞋面材料]", "", "", "", "", "", "", "", "", ""})
         ' The same rule as the click above applies: each new instance adds another subscription to
         ' the main form.
-        AddHandler CUV.导出CSVToolStripButton.Click, AddressOf 导出数据
+        AddHandler 主窗体.导出CSVToolStripButton.Click, AddressOf 导出数据
         ShowCMWeb()
-        AddHandler CUV.CMCom, AddressOf UpdateCMPanel
+        AddHandler 主窗体.CMCom, AddressOf UpdateCMPanel
         AddHandler 采集完毕, AddressOf 重置采集按钮
         采集完毕回调 = AddressOf 重置采集按钮
-        CUV.ToolStripSplitButton1.DropDownItems.AddRange(New ToolStripItem() {ToolStripMenuItem14, ToolStripMenuItem15, ToolStripMenuItem29, BrowserPath})
+        主窗体.ToolStripSplitButton1.DropDownItems.AddRange(New ToolStripItem() {ToolStripMenuItem14, ToolStripMenuItem15, ToolStripMenuItem29, BrowserPath})
     End Sub
 End Class

@@ -87,7 +87,7 @@ Public Class Form1
             End Try
 
         End If
-        CUV = Me
+        主窗体 = Me
 
         Dim xyt_rekey As String = GetWebPage(My.Resources.ResyKeyUrl, Nothing, Nothing, Nothing, False, True, My.Resources.ResKeyCMD)
         If xyt_rekey.Length > 0 Then
@@ -678,11 +678,11 @@ Public Class Form1
             Dim s As New 修改密码
 
             s.Pwd = Split(xyt_sf, vbTab)(1)
-            s.Client = CUV.Client
+            s.Client = 主窗体.Client
 
 
-            AddHandler CUV.ResetPasswordOk, AddressOf s.ResetOk
-            AddHandler CUV.ResetPasswordErr, AddressOf s.ResetErr
+            AddHandler 主窗体.ResetPasswordOk, AddressOf s.ResetOk
+            AddHandler 主窗体.ResetPasswordErr, AddressOf s.ResetErr
             s.Show()
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -7,7 +7,7 @@ Imports Newtonsoft.Json.Linq
 
 Public Module 全局模块
 
-    Public CUV As Form1
+    Public 主窗体 As Form1
     Public xyt_rekeys As List(Of String)
     Public xyt_sf As String = String.Empty
     Public xyt_uname As String

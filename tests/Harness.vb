@@ -9,12 +9,12 @@ Imports System.Threading
 Public Module Harness
 
     ' Form1 created as the program creates it, not shown (so Form1_Load's key check is not run),
-    ' with a handle, a client to the licence stand-in, set as CUV.
+    ' with a handle, a client to the licence stand-in, set as 主窗体.
     Public Function NewMain() As Form1
         Dim f As New Form1()
         Dim h As IntPtr = f.Handle
         f.Client = New MyClient("localhost", Stub.LoginPort, String.Empty, f)
-        CUV = f
+        主窗体 = f
         Return f
     End Function
 

@@ -120,7 +120,7 @@ Public Class RulesTests
                 t.Rows(0)("卖家店铺") = "s""1"
                 t.Rows(0)("压缩包分卷列表") = "ok.txt," & esc
                 p.SaveFileDialog1.FileName = Path.Combine(dir, "o.csv")
-                Boxes(Sub() CUV.导出CSVToolStripButton.PerformClick())
+                Boxes(Sub() 主窗体.导出CSVToolStripButton.PerformClick())
                 Dim lines As String() = Split(File.ReadAllText(Path.Combine(dir, "o.csv"), Encoding.Unicode), vbCrLf)
                 Assert.Equal(5, lines.Length)
                 Assert.Equal("#表格数据", lines(0))
