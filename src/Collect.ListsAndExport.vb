@@ -149,13 +149,13 @@ Partial Public Class 采集
         End Try
     End Function
     '在主窗体上显示处理状态和进度
-    Private Sub 设置状态(ByVal filepath As String, ByVal NeedBegin As Boolean, ByVal row As Integer, ByVal max As Integer)
+    Private Sub 设置状态(ByVal statusText As String, ByVal NeedBegin As Boolean, ByVal row As Integer, ByVal max As Integer)
         ' BeginInvoke queues the call on the UI thread and does not wait, so worker threads can
         ' report without blocking.
         If Me.InvokeRequired Then
-            Me.BeginInvoke(New StatusCallback(AddressOf 设置状态), New Object() {filepath, NeedBegin, row, max})
+            Me.BeginInvoke(New StatusCallback(AddressOf 设置状态), New Object() {statusText, NeedBegin, row, max})
         Else
-            主窗体.StateText.Text = filepath
+            主窗体.StateText.Text = statusText
             主窗体.loading.Visible = NeedBegin
             If row >= 0 Then
                 主窗体.Progress.Visible = True
