@@ -5,7 +5,7 @@ Imports System.Threading
 Imports R = ralrilio.My.Resources.Resources
 Imports S = ralrilio.My.MySettingsProperty
 
-' The main window (Form1) behind its licence gate; job 1 runs the program itself.
+' The main window (Form1) behind its licence gate; the start test runs the program itself.
 Public Class MainWindowTests
     Implements IDisposable
 
@@ -116,7 +116,7 @@ Public Class MainWindowTests
         Assert.Equal(marked, l.Image IsNot Nothing)
     End Sub
 
-    ' Job 1: Start
+    ' Start
     <Fact>
     Public Sub StartEndsAtTheRefusedKey()
         DefaultStub()
@@ -138,7 +138,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    ' Job 2: Log in
+    ' Log in
     <Fact>
     Public Sub LoginIsRefused()
         Host(f.GroupBox1)
@@ -163,7 +163,7 @@ Public Class MainWindowTests
         Assert.Equal({"登录|" & R.NoHost}, Boxes(AddressOf f.登录Button.PerformClick))
     End Sub
 
-    ' Job 3: Register
+    ' Register
     <Fact>
     Public Sub RegisterIsRefused()
         Host(f.GroupBox1)
@@ -190,7 +190,7 @@ Public Class MainWindowTests
         Assert.True(f.立即注册Button.Enabled)
     End Sub
 
-    ' Job 4: Register form marks
+    ' Register form marks
     <Fact>
     Public Sub RegisterMarks()
         Host(f.GroupBox1)
@@ -210,7 +210,7 @@ Public Class MainWindowTests
         Assert.True(f.登录Button.Visible AndAlso Not f.重复密码TextBox.Visible AndAlso Not f.Label6.Visible)
     End Sub
 
-    ' Job 5: Verify account for a forgotten password
+    ' Verify account for a forgotten password
     <Fact>
     Public Sub VerifyAccount()
         Host(f.GroupBox1)
@@ -233,7 +233,7 @@ Public Class MainWindowTests
         Assert.Null(Com.[Public].ReadValue("None", "Name"))
     End Sub
 
-    ' Job 6: Remember password
+    ' Remember password
     <Fact>
     Public Sub RememberPassword()
         Host(f.GroupBox1)
@@ -243,7 +243,7 @@ Public Class MainWindowTests
         Assert.Equal(String.Empty, S.Settings.AutoLogin)
     End Sub
 
-    ' Job 7: Retry count
+    ' Retry count
     <Fact>
     Public Sub RetryCount()
         Dim redo As Byte = S.Settings.ReDoCnt
@@ -259,7 +259,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    ' Job 8: Help, guide, website
+    ' Help, guide, website
     <Fact>
     Public Sub HelpGuideWebsite()
         f.ToolStripButton4.Visible = True
@@ -271,7 +271,7 @@ Public Class MainWindowTests
         Assert.Equal(Enumerable.Repeat("|" & R.noIe6, If(CanOpen(), 0, 3)), seen)
     End Sub
 
-    ' Job 9: About
+    ' About
     <Fact>
     Public Sub AboutShowsOnce()
         f.登录状态ToolStripStatusLabel.PerformClick()
@@ -285,7 +285,7 @@ Public Class MainWindowTests
         Assert.Empty(Application.OpenForms.OfType(Of frmAbout))
     End Sub
 
-    ' Job 10: Change password
+    ' Change password
     <Fact>
     Public Sub ChangePasswordIsRefused()
         xyt_sf = "acc" & vbTab & "pw"
@@ -314,7 +314,7 @@ Public Class MainWindowTests
         Assert.Equal(s.Text & "|" & R.PwdNotSame, ok())
     End Sub
 
-    ' Job 11: Reconnect / update
+    ' Reconnect / update
     <Fact>
     Public Sub UpdateWithoutLoginExe()
         ' Opening LoginUrl afterwards throws where Mono finds no way to open an address (as here).
@@ -326,7 +326,7 @@ Public Class MainWindowTests
                                                End Sub))
     End Sub
 
-    ' Job 12: Rolling messages
+    ' Rolling messages
     <Fact>
     Public Sub RollingMessage()
         Host(f.RockMsgPanel1)
@@ -350,7 +350,7 @@ Public Class MainWindowTests
         Assert.True(f.RockMsgPanel1.Visible)
     End Sub
 
-    ' Job 13: Server messages
+    ' Server messages
     <Fact>
     Public Sub LoginOkStartsWorkAndRelogsIn()
         auto = New Windows.Forms.Timer With {.Interval = 60000}
@@ -403,7 +403,7 @@ Public Class MainWindowTests
         Assert.True(f.CMWeb Is Nothing AndAlso f.ToolStrip1.Items.OfType(Of ToolStripControlHost).Any())
     End Sub
 
-    ' Job 14: Ads
+    ' Ads
     <Fact>
     Public Sub AdsLoadWithoutEndingTheProgram()
         DefaultStub()
@@ -414,7 +414,7 @@ Public Class MainWindowTests
         Assert.Single(f.ToolStrip1.Items.OfType(Of ToolStripControlHost))
     End Sub
 
-    ' Job 15: Closing
+    ' Closing
     <Fact>
     Public Sub ClosingDisconnectsAndEmptiesSave()
         Dim save As String = Application.StartupPath & R.save

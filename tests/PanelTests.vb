@@ -56,7 +56,7 @@ End Module
 
 Public Class PanelTests
 
-    ' Job 16: Add a shop address
+    ' Add a shop address
     <Fact>
     Public Sub AddShopAddress()
         Dim p As 采集 = NewPanel(NewMain())
@@ -71,7 +71,7 @@ Public Class PanelTests
         Assert.Equal({"http://shop.test", "https://shop.test"}, Texts(p.店铺列表TreeView))
     End Sub
 
-    ' Job 17: Add an item address
+    ' Add an item address
     <Fact>
     Public Sub AddItemAddress()
         Dim p As 采集 = NewPanel(NewMain())
@@ -85,7 +85,7 @@ Public Class PanelTests
         Assert.Equal("https://item.test/item.htm?id=8", Texts(p.单品列表TreeView).Last())
     End Sub
 
-    ' Job 18: Drag and drop
+    ' Drag and drop
     <Fact>
     Public Sub DropAddresses()
         Dim p As 采集 = NewPanel(NewMain())
@@ -97,7 +97,7 @@ Public Class PanelTests
         Assert.Equal({"http://item.test/item.htm?id=1", "http://item.test/item.htm?id=2"}, Texts(p.单品列表TreeView))
     End Sub
 
-    ' Job 19: List menu
+    ' List menu
     <Fact>
     Public Sub ListMenu()
         Using pages As New Pages()
@@ -124,7 +124,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 20: Start collection
+    ' Start collection
     <Fact>
     Public Sub StartCollection()
         Using pages As New Pages()
@@ -139,7 +139,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 21: Stop collection
+    ' Stop collection
     <Fact>
     Public Sub StopCollection()
         Using pages As New Pages()
@@ -165,7 +165,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 22: Grid (the blank header names hide every column, so no cell of column 0 can be clicked)
+    ' Grid (the blank header names hide every column, so no cell of column 0 can be clicked)
     <Fact>
     Public Sub GridNumbersAndCount()
         Using pages As New Pages()
@@ -183,7 +183,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 23: Item details
+    ' Item details
     <Fact>
     Public Sub ItemDetails()
         Using pages As New Pages()
@@ -215,7 +215,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 24: Pictures
+    ' Pictures
     <Fact>
     Public Sub ItemPictures()
         Using pages As New Pages()
@@ -237,7 +237,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 25: Export
+    ' Export
     <Fact>
     Public Sub ExportCheckedRows()
         Using pages As New Pages()
@@ -256,7 +256,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 26: Categories
+    ' Categories
     <Fact>
     Public Sub LoadCategories()
         Dim f As Form1 = NewMain()
@@ -269,7 +269,7 @@ Public Class PanelTests
         Assert.False(p.加载类目Label.Visible)
     End Sub
 
-    ' Job 27: Parse a saved item page
+    ' Parse a saved item page
     <Fact>
     Public Sub ParseSavedPage()
         Using pages As New Pages()
@@ -287,7 +287,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 28: Cache settings
+    ' Cache settings
     <Fact>
     Public Sub CacheSettings()
         Dim f As Form1 = NewMain()
@@ -299,7 +299,7 @@ Public Class PanelTests
         Assert.Equal({True, False, True}, {p.ToolStripMenuItem15.Enabled, p.ToolStripMenuItem29.Available, p.BrowserPath.Enabled})
     End Sub
 
-    ' Job 29: 可以处理()
+    ' 可以处理()
     <Fact>
     Public Sub CanProcess()
         Dim p As 采集 = NewPanel(NewMain())
@@ -309,7 +309,7 @@ Public Class PanelTests
         Assert.Equal(1, seen.Count)
     End Sub
 
-    ' Job 30: Status and progress
+    ' Status and progress
     <Fact>
     Public Sub StatusAndProgress()
         Using pages As New Pages()
@@ -324,7 +324,7 @@ Public Class PanelTests
         End Using
     End Sub
 
-    ' Job 31: The CM panel (CMCom is raised only by CMWeb's DocumentCompleted, which Mono never fires)
+    ' The CM panel (CMCom is raised only by CMWeb's DocumentCompleted, which Mono never fires)
     <Fact>
     Public Sub CMPanelHiddenWithoutCM()
         Dim f As Form1 = NewMain()
